@@ -3,8 +3,6 @@ Imports System.Net.Mail
 Imports System.Runtime.InteropServices
 Partial Module Module1
 
-    Public Declare Function GetTickCount Lib "kernel32" () As Long
-
     'os parms
 
 

@@ -225,7 +225,7 @@ Pedit_nro:
 							If Len(Trim(dt)) < 11 Then
 								f_dtgra = "'" & Fg_dt_hora_traco(Trim(dt), "yyyy-MM-dd") & "'"
 							Else
-								f_dtgra = "'" & Fg_dt_hora_traco(Trim(dt), "yyyy-MM-dd hh:nn:ss") & "'"
+								f_dtgra = "'" & Fg_dt_hora_traco(Trim(dt), "yyyy-MM-dd HH:mm:ss") & "'"
 							End If
 						Else
 							If Len(Trim(dt)) < 11 Then
@@ -323,7 +323,7 @@ Pdata:
 					f_dthgra = "'" & Fg_rec_strg(dth, "yyyyMMdd hh:nn") & "'"
 				Else
 					If g_base = "mysql" Then
-						f_dthgra = "'" & Fg_dt_hora_traco(dth, "yyyy-MM-dd hh:nn") & "'"
+						f_dthgra = "'" & Fg_dt_hora_traco(dth, "yyyy-MM-dd HH:mm") & "'"
 					Else
 						f_dthgra = " cdate('" & Fg_rec_strg(dth, "dd/MM/yyyy HH:mm") & "') "
 					End If

@@ -187,7 +187,13 @@ Partial Module Module1
     Sub Main()
         Dim p_tela As String
         p_tela = 1
+        g_command = Command()
+        g_envia_banco = g_command
+        g_usuario = piece(g_command, 5, "|")
         Call sb_seta_variaveis_iniciais()
+        If g_erro <> "" Then Exit Sub
+        If g_abriu_db = "sim" Then Fp_ccusto_usuario()
+        If InStr(1, g_command, "proc_midalix", vbBinaryCompare) > 0 Then Application.Run(FEnviarAquivo)
 
     End Sub
 

@@ -1,0 +1,4 @@
+Namespace Controlid
+    Public Class RepCid
+    End Class
+End Namespace

@@ -1,0 +1,82 @@
+Imports System.Reflection
+
+''' <summary>
+''' Runs AcessoRemoto as SISFOR starts it (Module1.Main with this process's command line) and
+''' works its windows with the steps in ACESSOREMOTO_PASSOS, one a line:
+'''   clique:controle  duplo:controle  tecla:controle=Enter  valor:controle=texto
+'''   mostra:controle  global:variavel  resposta:Yes|No|OK|Cancel  fecha
+''' Each message box is written as "MSG: texto" and answered with the next resposta (else OK).
+''' When the steps are done it writes "FIM" and ends.
+''' </summary>
+Module Conduz
+    Private ReadOnly passos As New Queue(Of String)
+    Private ReadOnly respostas As New Queue(Of String)
+    Private WithEvents relogio As New Timer With {.Interval = 150}
+    Private ocupado As Boolean
+
+    Sub Main()
+        Console.OutputEncoding = Text.Encoding.UTF8
+        For Each p In (Environment.GetEnvironmentVariable("ACESSOREMOTO_PASSOS") & "").Split(ChrW(10))
+            If p.StartsWith("resposta:") Then
+                respostas.Enqueue(p.Substring(9))
+            ElseIf p <> "" Then
+                passos.Enqueue(p)
+            End If
+        Next
+        relogio.Start()
+        AcessoRemoto.Module1.Main()
+        Escrever("FIM")
+    End Sub
+
+    Sub Escrever(texto As String)
+        Console.WriteLine(texto.Replace(vbCr, " ").Replace(vbLf, " "))
+        Console.Out.Flush()
+    End Sub
+
+    Private Sub relogio_Tick(sender As Object, e As EventArgs) Handles relogio.Tick
+        Dim formularios = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToList()
+        Dim caixa = formularios.FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+        If caixa IsNot Nothing Then
+            Escrever("MSG: " & CStr(caixa.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(caixa)))
+            caixa.DialogResult = [Enum].Parse(GetType(DialogResult), If(respostas.Count > 0, respostas.Dequeue(), "OK"))
+            Return
+        End If
+        If ocupado OrElse formularios.Count = 0 Then Return
+        If passos.Count = 0 Then
+            Escrever("FIM")
+            Environment.Exit(0)
+        End If
+        ocupado = True
+        Passo(formularios.Last(), passos.Dequeue())
+        ocupado = False
+    End Sub
+
+    Private Sub Passo(janela As Form, passo As String)
+        Dim verbo = passo.Split(":"c)(0)
+        Dim resto = passo.Substring(verbo.Length + 1)
+        Dim nome = resto.Split("="c)(0)
+        Dim valor = If(resto.Contains("="), resto.Substring(nome.Length + 1), "")
+        Dim controle As Control = If(nome = janela.Name, janela, janela.Controls.Find(nome, True).FirstOrDefault())
+        Select Case verbo
+            Case "clique" : Chamar(controle, "OnClick", EventArgs.Empty)
+            Case "duplo" : Chamar(controle, "OnDoubleClick", EventArgs.Empty)
+            Case "tecla" : Chamar(controle, "OnKeyDown", New KeyEventArgs([Enum].Parse(GetType(Keys), valor)))
+            Case "valor" : controle.Text = valor
+            Case "fecha" : janela.Close()
+            Case "global"
+                Escrever(nome & ": " & CStr(GetType(AcessoRemoto.Module1).GetField(nome).GetValue(Nothing)))
+            Case "mostra"
+                Escrever(nome & ": " & controle.Text)
+                Dim itens As IList = If(TypeOf controle Is ListBox, DirectCast(controle, ListBox).Items, If(TypeOf controle Is ComboBox, DirectCast(controle, ComboBox).Items, Nothing))
+                If itens IsNot Nothing Then
+                    For i = 0 To itens.Count - 1
+                        Escrever(nome & "[" & i & "]: " & CStr(itens(i)))
+                    Next
+                End If
+        End Select
+    End Sub
+
+    Private Sub Chamar(controle As Control, metodo As String, argumento As EventArgs)
+        controle.GetType().GetMethod(metodo, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {argumento.GetType()}, Nothing).Invoke(controle, {argumento})
+    End Sub
+End Module

@@ -1,0 +1,21 @@
+Imports System.IO
+
+Public Class InicioTests
+    <Fact>
+    Public Sub ProcMidalixAbreBancoLeEmpresaEMostraJanela()
+        Dim saida = New Janela().Rodar("proc_midalix|x|x|x|adm|x", "mostra:FEnviarAquivo", "global:g_abriu_db", "global:g_ccustog_usuario")
+        Assert.Contains("FEnviarAquivo: Enviar Arquivos para Internet", saida)
+        Assert.Contains("g_abriu_db: sim", saida)
+        Assert.Contains("g_ccustog_usuario: 'Escritório'", saida)
+    End Sub
+
+    <Fact>
+    Public Sub BancoQueNaoAbreMostraAMensagemDoProgramaESai()
+        Dim janela As New Janela()
+        File.WriteAllText(Path.Combine(janela.Pasta, "multsis.ini"), "access" & vbLf & ".\sisfor.mdb" & vbLf)
+        Dim saida = janela.Rodar("proc_midalix|x|x|x|adm|x", "mostra:FEnviarAquivo")
+        Assert.Contains("MSG: Usuário do SISFOR , não foi possível abrir o banco de dados", saida)
+        Assert.Contains("Provider cannot be found", saida)
+        Assert.DoesNotContain("FEnviarAquivo:", saida)
+    End Sub
+End Class
