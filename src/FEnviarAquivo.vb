@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class FEnviarAquivo
 
-    Private Sub cmd_enviar_arquivos_Click(sender As Object, e As EventArgs)
+    Private Sub cmd_enviar_arquivos_Click(sender As Object, e As EventArgs) Handles cmd_enviar_arquivos.Click
 
         proc_midalix()
         ' Disabled after the run so the same list is not uploaded twice from this form.
@@ -157,7 +157,7 @@ erro_:
     End Sub
 
 
-    Private Sub cmd_enviar_email_Click(sender As Object, e As EventArgs)
+    Private Sub cmd_enviar_email_Click(sender As Object, e As EventArgs) Handles cmd_enviar_email.Click
         Dim s As String
         ' The command line is the browser executable, a space, then the mailing page URL.
         s = g_navegador
@@ -170,11 +170,10 @@ erro_:
     End Sub
 
     ''' <summary>
-    ''' Empties proc_midalix.txt in the working directory itself, not the copy under "Boleto
-    ''' Internet", and then overwrites the remote copy with it. PrintLine leaves a single line break
-    ''' in the file.
+    ''' Empties the list file "Boleto Internet\proc_midalix.txt" that proc_midalix reads, and then
+    ''' overwrites the remote copy with it. PrintLine leaves a single line break in the file.
     ''' </summary>
-    Private Sub cmd_limpar_arquivo_Click(sender As Object, e As EventArgs)
+    Private Sub cmd_limpar_arquivo_Click(sender As Object, e As EventArgs) Handles cmd_limpar_arquivo.Click
 
         On Error GoTo err_
 
@@ -187,7 +186,7 @@ erro_:
 
         arq_nome = "proc_midalix.txt"
 
-        pasta = System.Environment.CurrentDirectory & "\" & arq_nome
+        pasta = System.Environment.CurrentDirectory & "\Boleto Internet\" & arq_nome
 
 
         arquivo = FreeFile()
@@ -252,11 +251,15 @@ err_:
         arquivo_nome = piece(g_envia_banco, 4, "|")
         msg_arquivo = arquivo_nome
 
+        ' Full paths, so that under Mono (MONO_IOMAP) the drive-letter folders are mapped as well.
+        Dim temp1 As String = IO.Path.GetFullPath("c:\temp1")
+        Dim temp2 As String = IO.Path.GetFullPath("c:\temp2")
+
         '-----------------------------------------------------------------------------------
         'Verificando e criando os temporarios 1 e 2
         '-----------------------------------------------------------------------------------
         ' Criando temp 1
-        Arq_cria_pasta("c:\temp1")
+        Arq_cria_pasta(temp1)
         ' The Arq_ helpers report failure through g_erro. It is cleared before leaving so the next
         ' check does not see a stale message.
         If g_erro <> "" Then
@@ -266,7 +269,7 @@ err_:
         End If
 
         ' Criando temp 2
-        Arq_cria_pasta("c:\temp2")
+        Arq_cria_pasta(temp2)
         If g_erro <> "" Then
             MsgBox(g_erro, vbExclamation)
             g_erro = ""
@@ -276,7 +279,7 @@ err_:
         '-----------------------------------------------------------------------------------
         ' Excluindo arquivo temporario com o nome de sisfor.mdb
         '-----------------------------------------------------------------------------------
-        Arq_excluir_arquivo("c:\temp2\sisfor.mdb")
+        Arq_excluir_arquivo(temp2 & "\sisfor.mdb")
         ' Old copies are removed first so a previous run's database or archive is not what gets
         ' sent.
         If g_erro <> "" Then
@@ -286,7 +289,7 @@ err_:
         End If
 
         ' Excluindo arquivo temporario com o nome de a.zip
-        Arq_excluir_arquivo("c:\temp1\a.zip")
+        Arq_excluir_arquivo(temp1 & "\a.zip")
         If g_erro <> "" Then
             MsgBox(g_erro, vbExclamation)
             g_erro = ""
@@ -297,7 +300,7 @@ err_:
         '-----------------------------------------------------------------------------------
         ' Copiando o arquivo com o nome sisfor.mdb
         '-----------------------------------------------------------------------------------
-        Arq_copia_de_pasta_para_pasta(piece(g_envia_banco, 3, "|"), "c:\temp2\sisfor.mdb")
+        Arq_copia_de_pasta_para_pasta(piece(g_envia_banco, 3, "|"), temp2 & "\sisfor.mdb")
         If g_erro <> "" Then
             MsgBox(g_erro, vbExclamation)
             g_erro = ""
@@ -307,7 +310,7 @@ err_:
         '-----------------------------------------------------------------------------------
 
         ' Compactando
-        Arq_compactar("C:\temp2", "C:\temp1\a.zip")
+        Arq_compactar(temp2, temp1 & "\a.zip")
         If g_erro <> "" Then
             MsgBox(g_erro, vbExclamation)
             g_erro = ""
@@ -316,7 +319,7 @@ err_:
 
         ' Enviando para o site
         destino = g_ftp_envia_arquivo & arquivo_nome
-        My.Computer.Network.UploadFile("c:\temp1\a.zip", destino, g_ftp_username, g_ftp_password)
+        My.Computer.Network.UploadFile(temp1 & "\a.zip", destino, g_ftp_username, g_ftp_password)
         Application.DoEvents()
 
         MsgBox("Arquivo Enviado  Clique [OK] para voltar ao SISFOR")

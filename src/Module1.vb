@@ -163,7 +163,10 @@ Partial Module Module1
     Private Declare Function GetSystemDirectory Lib "kernel32" Alias "GetSystemDirectoryA" (ByVal lpBuffer As String, ByVal nSize As Long) As Long
     Private Declare Function GetComputerName Lib "kernel32" Alias "GetComputerNameA" (ByVal lpBuffer As String, ByVal nSize As Long) As Long
     Declare Function GetLogicalDrives Lib "kernel32" () As Long
-    Public Declare Function GetTickCount Lib "kernel32" () As Long
+    ' Milliseconds since the system started, as kernel32's GetTickCount gives them.
+    Public Function GetTickCount() As Long
+        Return Environment.TickCount
+    End Function
     Public Declare Sub mouse_event Lib "user32" (ByVal dwFlags As UInt32, ByVal dx As Int32, ByVal dy As Int32, ByVal dwData As Int32, ByVal dwExtraInfo As UInt32)
 
     '' For mouse_event ''

@@ -15,7 +15,7 @@ Module Conduz
     Private ocupado As Boolean
 
     Sub Main()
-        Console.OutputEncoding = Text.Encoding.UTF8
+        Console.OutputEncoding = New Text.UTF8Encoding(False)
         For Each p In (Environment.GetEnvironmentVariable("ACESSOREMOTO_PASSOS") & "").Split(ChrW(10))
             If p.StartsWith("resposta:") Then
                 respostas.Enqueue(p.Substring(9))
@@ -46,8 +46,19 @@ Module Conduz
             Escrever("FIM")
             Environment.Exit(0)
         End If
+        ' The step runs from the window's queue, not inside Tick, so that the timer keeps ticking
+        ' (and answering message boxes) while the step waits in a modal loop.
         ocupado = True
-        Passo(formularios.Last(), passos.Dequeue())
+        Dim janela = formularios.Last(), proximo = passos.Dequeue()
+        janela.BeginInvoke(Sub() Executar(janela, proximo))
+    End Sub
+
+    Private Sub Executar(janela As Form, texto As String)
+        Try
+            Passo(janela, texto)
+        Catch ex As Exception
+            Escrever("ERRO: " & texto & ": " & ex.ToString())
+        End Try
         ocupado = False
     End Sub
 
@@ -58,7 +69,8 @@ Module Conduz
         Dim valor = If(resto.Contains("="), resto.Substring(nome.Length + 1), "")
         Dim controle As Control = If(nome = janela.Name, janela, janela.Controls.Find(nome, True).FirstOrDefault())
         Select Case verbo
-            Case "clique" : Chamar(controle, "OnClick", EventArgs.Empty)
+            Case "clique"
+                If controle.Enabled Then Chamar(controle, "OnClick", EventArgs.Empty) Else Escrever("DESABILITADO: " & nome)
             Case "duplo" : Chamar(controle, "OnDoubleClick", EventArgs.Empty)
             Case "tecla" : Chamar(controle, "OnKeyDown", New KeyEventArgs([Enum].Parse(GetType(Keys), valor)))
             Case "valor" : controle.Text = valor

@@ -1,4 +1,7 @@
 Imports System.IO
+Imports MySqlConnector
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
 ''' Starts AcessoRemoto in its own process, as SISFOR does, in a fresh working folder that holds
@@ -7,6 +10,7 @@ Imports System.IO
 Public Class Janela
     Public ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "acessoremoto-" & Guid.NewGuid().ToString("N"))
     Public Shared ReadOnly Programa As String = AppDomain.CurrentDomain.BaseDirectory
+    Public Shared ReadOnly Ftp As String = If(Environment.GetEnvironmentVariable("FTP_DIR"), "/tmp/acessoremoto-ftp")
 
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(Pasta, "Foto"))
@@ -15,6 +19,28 @@ Public Class Janela
             File.Copy(Path.Combine(Programa, ini), Path.Combine(Pasta, ini))
         Next
     End Sub
+
+    ''' <summary>Runs SQL on the sisfor database, with "?" values as parameters.</summary>
+    Public Shared Sub Banco(sql As String, ParamArray valores() As Object)
+        Using con As New MySqlConnection("Server=localhost;Database=sisfor;User ID=sisoper;Password=<db_password>;SslMode=None")
+            con.Open()
+            Using cmd As New MySqlCommand(sql, con)
+                For Each v In valores
+                    cmd.Parameters.AddWithValue("", v)
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>A browser that records its calls; it becomes the company's g_navegador.</summary>
+    Public Function Navegador() As String
+        Dim script = Path.Combine(Pasta, "navegador.sh")
+        File.WriteAllText(script, "#!/bin/sh" & vbLf & "echo ""$*"" >> """ & Pasta & "/navegador.log""" & vbLf)
+        Process.Start("chmod", "+x " & script).WaitForExit()
+        Banco("update tb_empresa set tb_empresa_navegador = ? where tb_empresa_codigo = 1", script)
+        Return Path.Combine(Pasta, "navegador.log")
+    End Function
 
     Public Function Rodar(comando As String, ParamArray passos() As String) As String
         Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(Programa, "AcessoRemoto.Tests.exe") & """ """ & comando & """") With {
@@ -25,5 +51,14 @@ Public Class Janela
             If Not p.WaitForExit(90000) Then p.Kill()
             Return saida.Result
         End Using
+    End Function
+
+    ''' <summary>Waits a little for a file that a launched program writes.</summary>
+    Public Shared Function Esperar(arquivo As String) As String
+        For i = 1 To 50
+            If File.Exists(arquivo) AndAlso File.ReadAllText(arquivo) <> "" Then Return File.ReadAllText(arquivo)
+            Threading.Thread.Sleep(200)
+        Next
+        Return ""
     End Function
 End Class
