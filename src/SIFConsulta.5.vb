@@ -53,7 +53,7 @@ Partial Public Class SIFConsulta
     ''' <summary>
     ''' Selects the line without the guards List1_Click applies.
     ''' </summary>
-    Private Sub List1_DblClick()
+    Private Sub List1_DblClick() Handles List1.DoubleClick
 
         Call selecionou_uma_linha_List1()
 

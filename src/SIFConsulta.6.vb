@@ -242,14 +242,15 @@ Partial Public Class SIFConsulta
 
     ''' <summary>
     ''' On failure the picture is cleared and the error description is returned. Image.FromFile
-    ''' keeps the file locked while the image is in use.
+    ''' keeps the file locked while the image is in use. It does not go through Mono's MONO_IOMAP,
+    ''' so it gets the path with "/" (Windows takes it too).
     ''' </summary>
     Private Function rec_foto(ByVal p_nome_foto As Object) As Object
         On Error GoTo L0
 
 
         rec_foto = ""
-        Picture1.Image = Image.FromFile(p_nome_foto)
+        Picture1.Image = Image.FromFile(Replace(p_nome_foto, "\", "/"))
 
         Exit Function
 L0:
@@ -304,7 +305,7 @@ L0:
 
     ''' <summary>
     ''' Pads text to the pixel width of s_tamanho "m" characters and appends a tab, so rows line up
-    ''' in List1. Label5 must resize to its text for the measurements to mean anything.
+    ''' in List1, measured on Label5 by f_largura_label5.
     ''' </summary>
     Private Function f_tam(ByVal s_string, ByVal s_tamanho, ByVal s_alinhamento) As String
         Dim x, w_salva, w_tam_string, aux As Long
@@ -323,15 +324,15 @@ L0:
 
         f_tam = ""
         Label5.Text = Replace(Space(CInt(s_tamanho)), " ", "m")
-        w_tam_string = Label5.Width
+        w_tam_string = f_largura_label5()
         Label5.Text = w_string
-        w_salva = Label5.Width
+        w_salva = f_largura_label5()
         x = w_tam_string - w_salva
         If w_salva > 0 Then
             Label5.Text = Label5.Text & Space(1)
             ' aux is the pixel width of one space. It is forced to 1 so a zero width cannot divide
             ' by zero.
-            aux = (Label5.Width - w_salva)
+            aux = (f_largura_label5() - w_salva)
             If aux = 0 Then aux = 1
             ' The shortfall is estimated in spaces. For example, 80 px short with 4 px spaces
             ' gives CLng(19.867) = 20.
@@ -342,7 +343,7 @@ L0:
             End If
             ' If the estimate overshoots the target, the text before the estimated spaces were
             ' added is restored.
-            If (Label5.Width > w_tam_string) Then
+            If (f_largura_label5() > w_tam_string) Then
                 Label5.Text = w_string
             End If
         End If
@@ -350,14 +351,14 @@ L0:
         i = 1
         ' Spaces are added one at a time until the target width is reached: "e" pads on the right,
         ' "d" on the left, "c" on both sides.
-        While w_tam_string > Label5.Width
+        While w_tam_string > f_largura_label5()
             If (s_alinhamento = ("e")) Then '0-left
                 Label5.Text = w_string & Space(i)
             ElseIf (s_alinhamento = "d") Then
                 Label5.Text = Space(i) & w_string
             ElseIf (s_alinhamento = "c") Then
                 Label5.Text = Space(i) & w_string & Space(i - 1)
-                If w_tam_string <= Label5.Width Then
+                If w_tam_string <= f_largura_label5() Then
                     Exit While
                 End If
                 Label5.Text = Label5.Text & Space(1)
@@ -378,6 +379,14 @@ L0:
         End If
 
         f_tam = Label5.Text & Chr(9)
+    End Function
+
+    ''' <summary>
+    ''' Pixel width of Label5's text, trailing spaces included: Mono's AutoSize leaves them out, and
+    ''' f_tam pads with spaces until the width is reached.
+    ''' </summary>
+    Private Function f_largura_label5() As Long
+        Return TextRenderer.MeasureText(Label5.Text & "|", Label5.Font).Width - TextRenderer.MeasureText("|", Label5.Font).Width
     End Function
 
     Private Sub cmd_msg_Click(sender As Object, e As EventArgs) Handles cmd_msg.Click

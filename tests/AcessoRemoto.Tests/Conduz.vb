@@ -4,7 +4,7 @@ Imports System.Reflection
 ''' Runs AcessoRemoto as SISFOR starts it (Module1.Main with this process's command line) and
 ''' works its windows with the steps in ACESSOREMOTO_PASSOS, one a line:
 '''   clique:controle  duplo:controle  tecla:controle=Enter  valor:controle=texto
-'''   mostra:controle  global:variavel  resposta:Yes|No|OK|Cancel  fecha
+'''   mostra:controle  global:variavel  resposta:Yes|No|OK|Cancel  fecha  consulta:tipo|parametros
 ''' Each message box is written as "MSG: texto" and answered with the next resposta (else OK).
 ''' When the steps are done it writes "FIM" and ends.
 ''' </summary>
@@ -75,10 +75,21 @@ Module Conduz
             Case "tecla" : Chamar(controle, "OnKeyDown", New KeyEventArgs([Enum].Parse(GetType(Keys), valor)))
             Case "valor" : controle.Text = valor
             Case "fecha" : janela.Close()
+            Case "consulta"
+                ' As FRelogio opens it: the kind in g_tela_consulta, the form as a dialog, the row in xx.
+                AcessoRemoto.Module1.g_tela_consulta = resto
+                janela.BeginInvoke(Sub()
+                                       Dim consulta As New AcessoRemoto.SIFConsulta
+                                       consulta.ShowDialog()
+                                       Escrever("xx: " & CStr(AcessoRemoto.Module1.xx))
+                                   End Sub)
             Case "global"
                 Escrever(nome & ": " & CStr(GetType(AcessoRemoto.Module1).GetField(nome).GetValue(Nothing)))
             Case "mostra"
                 Escrever(nome & ": " & controle.Text)
+                If TypeOf controle Is RadioButton Then Escrever(nome & ".Checked: " & DirectCast(controle, RadioButton).Checked)
+                If TypeOf controle Is PictureBox Then Escrever(nome & ".Image: " & (DirectCast(controle, PictureBox).Image IsNot Nothing))
+                If TypeOf controle Is Label Then Escrever(nome & ".Visible: " & controle.Visible)
                 Dim itens As IList = If(TypeOf controle Is ListBox, DirectCast(controle, ListBox).Items, If(TypeOf controle Is ComboBox, DirectCast(controle, ComboBox).Items, Nothing))
                 If itens IsNot Nothing Then
                     For i = 0 To itens.Count - 1

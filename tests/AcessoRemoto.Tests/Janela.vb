@@ -48,7 +48,7 @@ Public Class Janela
         psi.EnvironmentVariables("ACESSOREMOTO_PASSOS") = String.Join(vbLf, passos)
         Using p = Process.Start(psi)
             Dim saida = p.StandardOutput.ReadToEndAsync()
-            If Not p.WaitForExit(90000) Then p.Kill()
+            If Not p.WaitForExit(40000) Then p.Kill()
             Return saida.Result
         End Using
     End Function
