@@ -39,7 +39,10 @@ mariadb_up() {
 xvfb_up() {
   if [ -z "${DISPLAY:-}" ]; then
     export DISPLAY=:99
-    [ -e /tmp/.X11-unix/X99 ] || (Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &)
+    if ! pgrep -x Xvfb >/dev/null; then
+      rm -f /tmp/.X99-lock /tmp/.X11-unix/X99
+      (Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &)
+    fi
     for _ in $(seq 20); do [ -e /tmp/.X11-unix/X99 ] && break; sleep 0.5; done
   fi
 }
