@@ -7,6 +7,7 @@ cd "$(dirname "$0")"
 ROOT=$PWD
 RUN=$ROOT/src/bin/Debug/net48
 FTP_DIR=${FTP_DIR:-/tmp/acessoremoto-ftp}
+MAIL_DIR=${MAIL_DIR:-/tmp/acessoremoto-mail}
 export MONO_IOMAP=all LANG=pt_BR.UTF-8 DOTNET_CLI_TELEMETRY_OPTOUT=1 DOTNET_NOLOGO=1 DOTNET_CLI_UI_LANGUAGE=en
 
 install() {
@@ -55,7 +56,14 @@ ftp_up() {
   fi
 }
 
-services() { hosts; mariadb_up; xvfb_up; ftp_up; }
+smtp_up() {
+  if ! (exec 3<>/dev/tcp/127.0.0.1/25) 2>/dev/null; then
+    (/usr/bin/python3 -m aiosmtpd -n -u -l 127.0.0.1:25 -c aiosmtpd.handlers.Mailbox "$MAIL_DIR" >/tmp/acessoremoto-smtp.log 2>&1 &)
+    for _ in $(seq 20); do (exec 3<>/dev/tcp/127.0.0.1/25) 2>/dev/null && break; sleep 0.5; done
+  fi
+}
+
+services() { hosts; mariadb_up; xvfb_up; ftp_up; smtp_up; }
 
 build() { dotnet build -v q --nologo "$1"; }
 

@@ -4,7 +4,7 @@
 Public Class FAcessoRemotoiw
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents cbo_id_remoto As New System.Windows.Forms.ComboBox
+    Friend WithEvents cbo_id_remoto As New System.Windows.Forms.ComboBox With {.Name = "cbo_id_remoto"}
 
     Public Sub New()
         Me.Text = "Acesso Remoto"

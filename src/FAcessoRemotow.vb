@@ -5,7 +5,7 @@
 Public Class FAcessoRemotow
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents List1 As New System.Windows.Forms.ListBox With {.Dock = DockStyle.Fill}
+    Friend WithEvents List1 As New System.Windows.Forms.ListBox With {.Name = "List1", .Dock = DockStyle.Fill}
 
     Public Sub New()
         Me.Text = "Acesso Remoto"

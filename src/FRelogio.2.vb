@@ -166,7 +166,7 @@ trata_erro:
 
             w_name = piece(w_codigo, 2, "|")
             w_registration = piece(w_codigo, 1, "|")
-            w_password = ""
+            w_password = 0
 
             w_folder = 0
             w_template = ""
@@ -344,13 +344,13 @@ trata_erro:
         i = 0
         z = 0
 
-        ' Each row i is compared with the rows after it. A swap sets w_indice to 0, which ends the
-        ' scan for this i.
+        ' Each row i is compared, letter by letter, with the rows after it. After a swap the scan
+        ' goes on with the row now at i, so row i ends up the smallest.
         Do While ve_array(i) <> ""
-            w_conteudo_1 = Trim(piece(ve_array(i), 4, Chr(9)))
+            w_conteudo_1 = Trim(piece(ve_array(i), 2, Chr(9)))
             z = i + 1
             Do While ve_array(z) <> ""
-                w_conteudo_2 = Trim(piece(ve_array(z), 4, Chr(9)))
+                w_conteudo_2 = Trim(piece(ve_array(z), 2, Chr(9)))
 
                 w_indice = 1
                 Do While Mid(w_conteudo_1, w_indice, 1) <> "" And Mid(w_conteudo_2, w_indice, 1) <> ""
@@ -359,10 +359,12 @@ trata_erro:
                         ve_array(i) = ve_array(z)
                         ve_array(z) = w_conteudo
                         w_indice = 0
+                        Exit Do
                     End If
-                    Exit Do
+                    If Asc(Mid(w_conteudo_1, w_indice, 1)) < Asc(Mid(w_conteudo_2, w_indice, 1)) Then Exit Do
+                    w_indice = w_indice + 1
                 Loop
-                If w_indice = 0 Then Exit Do
+                If w_indice = 0 Then w_conteudo_1 = w_conteudo_2
                 z = z + 1
             Loop
             i = i + 1
@@ -429,13 +431,12 @@ trata_erro:
             Do While ve_array(z) <> ""
                 w_conteudo_2 = Trim(piece(ve_array(z), 1, Chr(9)))
                 ' Val reads the leading digits of the CPF text, so the order is numeric: "9" sorts
-                ' before "10". After a swap the inner scan stops and i moves on.
+                ' before "10". After a swap the scan goes on with the row now at i.
                 If Val(w_conteudo_1) > Val(w_conteudo_2) Then
                     w_conteudo = ve_array(i)
                     ve_array(i) = ve_array(z)
                     ve_array(z) = w_conteudo
-                    w_indice = 0
-                    Exit Do
+                    w_conteudo_1 = w_conteudo_2
                 End If
                 If w_indice = 0 Then Exit Do
                 z = z + 1
@@ -486,7 +487,8 @@ trata_erro:
         End If
 
 
-        PictureBox1.ImageLocation = w_arquivo
+        ' ImageLocation does not go through Mono's MONO_IOMAP: the path goes with "/".
+        PictureBox1.ImageLocation = Replace(w_arquivo, "\", "/")
         PictureBox1.SizeMode = PictureBoxSizeMode.StretchImage
         Application.DoEvents()
 
@@ -530,7 +532,8 @@ trata_erro:
 
         ' Image.Save(path) without an ImageFormat writes the image's own raw format, so the file
         ' may not be JPEG despite the .jpg name.
-        PictureBox1.Image.Save(w_arquivo)
+        ' Image.Save does not go through Mono's MONO_IOMAP: the path goes with "/".
+        PictureBox1.Image.Save(Replace(w_arquivo, "\", "/"))
 
     End Sub
 

@@ -3,6 +3,8 @@ Imports System.Drawing
 
 Partial Module Module1
     Public g_site_midalix As String
+    Public g_smtp_host As String
+    Public g_email_suporte As String
 
     'conectar com banco
 
@@ -116,9 +118,10 @@ Partial Module Module1
             End If
         End If
 
-        ' This block repeats the steps above without setting g_empresa. If the database is already
+        ' This block repeats the steps above for the clock routines. If the database is already
         ' open, only the path variables change.
         If InStr(1, g_command, "relogio_rep", vbBinaryCompare) > 0 Then
+            g_empresa = 1
             g_endereco = g_path_aplicacao & "\"
             g_nome_db = "sisfor.mdb"
             g_nome_db_cliente = g_nome_db
@@ -200,6 +203,10 @@ Partial Module Module1
         g_ftp_boleto_pasta = "ftp://ftp.midalix.example/web/rec/"
         g_ftp_envia_arquivo = "ftp://ftp.midalix.example/web/work/"
         g_ftp_copiar_arquivo = "ftp://ftp.midalix.example/web/sisfor/"
+
+        ' Servidor de e-mail do relatório para o suporte (FRelogio)
+        g_smtp_host = "smtp.midalix.example"
+        g_email_suporte = "suporte@midalix.example"
 
         vbDefault = Cursors.Default
         vbHourglass = Cursors.WaitCursor

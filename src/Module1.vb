@@ -197,6 +197,7 @@ Partial Module Module1
         If g_erro <> "" Then Exit Sub
         If g_abriu_db = "sim" Then Fp_ccusto_usuario()
         If InStr(1, g_command, "proc_midalix", vbBinaryCompare) > 0 Then Application.Run(FEnviarAquivo)
+        If InStr(1, g_command, "relogio_rep", vbBinaryCompare) > 0 Then Application.Run(FRelogio)
 
     End Sub
 

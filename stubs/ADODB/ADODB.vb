@@ -196,4 +196,49 @@ Namespace ADODB
         End Sub
     End Class
 
+    Public Enum DataTypeEnum
+        adInteger = 3
+        adVarChar = 200
+    End Enum
+
+    Public Enum ParameterDirectionEnum
+        adParamInput = 1
+    End Enum
+
+    Public Class Parameter
+        Public Property Name As String
+        Public Property Type As DataTypeEnum
+        Public Property Value As Object
+    End Class
+
+    Public Class Parameters
+        Inherits List(Of Parameter)
+        Public Sub Append(parametro As Parameter)
+            Add(parametro)
+        End Sub
+    End Class
+
+    ''' <summary>A statement whose "?" markers take the Parameters in order.</summary>
+    Public Class Command
+        Public Property ActiveConnection As Connection
+        Public Property CommandText As String = ""
+        Public ReadOnly Property Parameters As New Parameters
+
+        Public Function CreateParameter(Optional Name As String = "", Optional Type As DataTypeEnum = DataTypeEnum.adVarChar, Optional Direction As ParameterDirectionEnum = ParameterDirectionEnum.adParamInput, Optional Size As Integer = 0, Optional Value As Object = Nothing) As Parameter
+            Return New Parameter With {.Name = Name, .Type = Type, .Value = Value}
+        End Function
+
+        ''' <summary>Runs the statement; a SELECT comes back as a static Recordset.</summary>
+        Public Function Execute() As Recordset
+            Dim rs As New Recordset With {.ActiveConnection = ActiveConnection}
+            Using cmd = ActiveConnection.Comando(CommandText)
+                For Each p In Parameters
+                    cmd.Parameters.AddWithValue("", p.Value)
+                Next
+                rs.Ler(ActiveConnection, cmd)
+            End Using
+            Return rs
+        End Function
+    End Class
+
 End Namespace

@@ -5,14 +5,15 @@ Imports System.Reflection
 ''' works its windows with the steps in ACESSOREMOTO_PASSOS, one a line:
 '''   clique:controle  duplo:controle  tecla:controle=Enter  valor:controle=texto
 '''   mostra:controle  global:variavel  resposta:Yes|No|OK|Cancel  fecha  consulta:tipo|parametros
-''' Each message box is written as "MSG: texto" and answered with the next resposta (else OK).
+''' Each message box is written as "MSG: texto"; one that asks is answered with the next resposta
+''' (else OK).
 ''' When the steps are done it writes "FIM" and ends.
 ''' </summary>
 Module Conduz
     Private ReadOnly passos As New Queue(Of String)
     Private ReadOnly respostas As New Queue(Of String)
     Private WithEvents relogio As New Timer With {.Interval = 150}
-    Private ocupado As Boolean
+    Private ReadOnly ocupadas As New List(Of Form)
 
     Sub Main()
         Console.OutputEncoding = New Text.UTF8Encoding(False)
@@ -38,18 +39,22 @@ Module Conduz
         Dim caixa = formularios.FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
         If caixa IsNot Nothing Then
             Escrever("MSG: " & CStr(caixa.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(caixa)))
-            caixa.DialogResult = [Enum].Parse(GetType(DialogResult), If(respostas.Count > 0, respostas.Dequeue(), "OK"))
+            ' A box with only OK takes no resposta.
+            Dim botoes As MessageBoxButtons = caixa.GetType().GetField("msgbox_buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(caixa)
+            caixa.DialogResult = [Enum].Parse(GetType(DialogResult), If(botoes <> MessageBoxButtons.OK AndAlso respostas.Count > 0, respostas.Dequeue(), "OK"))
             Return
         End If
-        If ocupado OrElse formularios.Count = 0 Then Return
+        ' A window whose step still runs takes no other; a dialog that the step opened does.
+        If formularios.Count = 0 OrElse ocupadas.Contains(formularios.Last()) Then Return
         If passos.Count = 0 Then
+            If ocupadas.Count > 0 Then Return
             Escrever("FIM")
             Environment.Exit(0)
         End If
         ' The step runs from the window's queue, not inside Tick, so that the timer keeps ticking
         ' (and answering message boxes) while the step waits in a modal loop.
-        ocupado = True
         Dim janela = formularios.Last(), proximo = passos.Dequeue()
+        ocupadas.Add(janela)
         janela.BeginInvoke(Sub() Executar(janela, proximo))
     End Sub
 
@@ -59,15 +64,15 @@ Module Conduz
         Catch ex As Exception
             Escrever("ERRO: " & texto & ": " & ex.ToString())
         End Try
-        ocupado = False
+        ocupadas.Remove(janela)
     End Sub
 
     Private Sub Passo(janela As Form, passo As String)
         Dim verbo = passo.Split(":"c)(0)
-        Dim resto = passo.Substring(verbo.Length + 1)
+        Dim resto = If(passo.Contains(":"), passo.Substring(verbo.Length + 1), "")
         Dim nome = resto.Split("="c)(0)
         Dim valor = If(resto.Contains("="), resto.Substring(nome.Length + 1), "")
-        Dim controle As Control = If(nome = janela.Name, janela, janela.Controls.Find(nome, True).FirstOrDefault())
+        Dim controle As Control = If(nome = janela.Name OrElse nome = "", janela, janela.Controls.Find(nome, True).FirstOrDefault())
         Select Case verbo
             Case "clique"
                 If controle.Enabled Then Chamar(controle, "OnClick", EventArgs.Empty) Else Escrever("DESABILITADO: " & nome)

@@ -1,0 +1,42 @@
+''' <summary>
+''' Shows the camera's picture; Capturar saves it as Foto\sisfoto_&lt;xx&gt;.jpg for the employee
+''' code that FRelogio puts in xx.
+''' </summary>
+Public Class frmcamera
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents pic_camera As New PictureBox With {.Name = "pic_camera", .Location = New Point(10, 10), .Size = New Size(320, 240), .SizeMode = PictureBoxSizeMode.StretchImage}
+    Friend WithEvents cmd_capturar As New Button With {.Name = "cmd_capturar", .Text = "Capturar", .Location = New Point(10, 260), .Size = New Size(100, 30)}
+    Friend WithEvents tmr_camera As New Timer With {.Interval = 200}
+    Private ReadOnly camera As New Webcam.Camera
+
+    Public Sub New()
+        Me.Name = "frmcamera"
+        Me.Text = "Tirar uma Foto"
+        Me.ClientSize = New Size(340, 300)
+        Me.Controls.Add(pic_camera)
+        Me.Controls.Add(cmd_capturar)
+    End Sub
+
+    Private Sub frmcamera_Load(sender As Object, e As EventArgs) Handles Me.Load
+        pic_camera.Image = camera.Quadro()
+        tmr_camera.Start()
+    End Sub
+
+    Private Sub tmr_camera_Tick(sender As Object, e As EventArgs) Handles tmr_camera.Tick
+        pic_camera.Image = camera.Quadro()
+    End Sub
+
+    Private Sub frmcamera_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        tmr_camera.Stop()
+    End Sub
+
+    Private Sub cmd_capturar_Click(sender As Object, e As EventArgs) Handles cmd_capturar.Click
+        Dim w_arquivo As String
+        ' The Foto folder beside the database, as FRelogio finds it. Image.Save does not go through
+        ' Mono's MONO_IOMAP, so it gets the path with "/" (Windows takes it too).
+        w_arquivo = Mid(g_ender_nome_db, 1, Len(g_ender_nome_db) - InStr(1, StrReverse(g_ender_nome_db), "\")) & "\Foto\sisfoto_" & xx & ".jpg"
+        pic_camera.Image.Save(Replace(w_arquivo, "\", "/"), Imaging.ImageFormat.Jpeg)
+        Me.Close()
+    End Sub
+End Class
