@@ -31,6 +31,8 @@ Partial Public Class FRelogio
             quadro.Location = New Point(Label1.Left, cbo_funcao_coletor.Bottom + 8)
         Next
 
+        ' The chosen clock's ID goes in txt_coletor, which the designer left under cbo_coletor.
+        txt_coletor.BringToFront()
         txt_coletor_nome.Text = ""
         txt_tb_funcionario_nome.Text = ""
         cbo_funcao_coletor.SelectedIndex = 0

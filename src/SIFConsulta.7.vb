@@ -20,6 +20,8 @@ Partial Public Class SIFConsulta
         wind_consulta = Array.IndexOf(w_consulta, w_tipo)
         If wind_consulta < 0 Then wind_consulta = 0
 
+        ' The alert frame is for messages, not for a lookup.
+        fra_msg.Visible = False
         If w_tipo = "funcionario" Then
             chk_nao_lista_funcionario_inativo.Visible = True
             Picture1.Visible = True
@@ -40,6 +42,8 @@ Partial Public Class SIFConsulta
         End If
 
         f_select(w_tipo)
+        ' The photo goes below the search controls; mostra_foto sizes the window to it.
+        Picture1.Top = cmd_pesquisar.Top + cmd_pesquisar.Height + 10
     End Sub
 
     ''' <summary>
