@@ -70,7 +70,8 @@ build() { dotnet build -v q --nologo "$1"; }
 case "${1:-}" in
   test)
     install; services; build tests/AcessoRemoto.Tests
-    dotnet test tests/AcessoRemoto.Tests --nologo --no-build ;;
+    dotnet test tests/AcessoRemoto.Tests --nologo --no-build | tee /tmp/acessoremoto-test.log
+    sed -nE 's/.*Failed: +([0-9]+), Passed: +([0-9]+).*/\2 passed, \1 failed/p' /tmp/acessoremoto-test.log ;;
   start)
     install; services; build src/AcessoRemoto.vbproj >/dev/null
     mkdir -p "$RUN/Foto" "$RUN/Boleto Internet"
