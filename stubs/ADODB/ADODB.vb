@@ -2,8 +2,6 @@
 ' here. It holds only the members AcessoRemoto calls and hands the work on to MariaDB through the
 ' MySqlConnector package. Errors are raised as COMException, as ADO raises them, so that On Error,
 ' Err.Number and Err.Description see them, and Connection.Errors carries them.
-Imports System.Runtime.InteropServices
-Imports MySqlConnector
 
 Namespace ADODB
 

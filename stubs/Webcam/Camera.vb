@@ -1,6 +1,5 @@
 ' Stand-in for the webcam behind frmcamera, a device that cannot be had here: it hands out plain
 ' frames, a coloured card with the time on it.
-Imports System.Drawing
 
 Namespace Webcam
     Public Class Camera

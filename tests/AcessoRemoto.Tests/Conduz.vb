@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' Runs AcessoRemoto as SISFOR starts it (Module1.Main with this process's command line) and
 ''' works its windows with the steps in ACESSOREMOTO_PASSOS, one a line:

@@ -1,6 +1,3 @@
-Imports System.IO
-Imports System.IO.Compression
-
 ''' <summary>FEnviarAquivo's five jobs, through the window as a proc_midalix command shows it.</summary>
 Public Class FEnviarAquivoTests
     Private Const Comando As String = "proc_midalix|x|x|x|adm|x"

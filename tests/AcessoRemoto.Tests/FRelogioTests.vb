@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>FRelogio's clock jobs, through the window as a relogio_rep command shows it, with the stand-in clock.</summary>
 Public Class FRelogioTests
     Private Const Comando As String = "relogio_rep|x|x|x|adm|x"

@@ -1,5 +1,3 @@
-Imports System.IO
-
 Public Class InicioTests
     <Fact>
     Public Sub ProcMidalixAbreBancoLeEmpresaEMostraJanela()

@@ -1,6 +1,3 @@
-Imports System.IO
-Imports MySqlConnector
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>

@@ -1,5 +1,3 @@
-Imports AcessoRemoto
-
 ''' <summary>The Module1 rules that the jobs rest on, run in this process on the sisfor database.</summary>
 Public Class Module1Tests
     Shared Sub New()

@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>SIFConsulta as a caller opens it: the kind in g_tela_consulta, shown as a dialog.</summary>
 Public Class SIFConsultaTests
     Private Const Comando As String = "proc_midalix|x|x|x|adm|x"
