@@ -1,6 +1,6 @@
 ' Stand-in for Controlid.RepCid, the library of the Control iD clock (a device that cannot be had
 ' here). Plain: it keeps one clock's users and photos in memory, by CPF, with only the members
-' that FRelogio calls.
+' that FRelogio calls; without a session (iDClass_Conectar) every call fails.
 Namespace Controlid
     Public Class RepCid
         Private Class Usuario
@@ -47,14 +47,16 @@ Namespace Controlid
         End Function
 
         Public Function RemoverUsuario(cpf As Long, cartao As UInteger) As Boolean
+            If iDClassSession = "" Then Return False
             LastLog = "Usuário removido: " & cpf
             Return usuarios.Remove(cpf)
         End Function
 
         ''' <summary>Starts reading the users; each iDClass_LerUsuario671 then gives the next one.</summary>
         Public Function iDClass_LerDadosUsuario(ByRef cpf As Long, ByRef nome As String, ByRef matricula As Long, ByRef senha As Integer, ByRef salt As String, ByRef admin As UInteger, ByRef cartao As UInteger, ByRef existe As Boolean, ByRef cartoes As String()) As Boolean
+            If iDClassSession = "" Then Return False
             leitura = usuarios.ToList().GetEnumerator()
-            Return iDClassSession <> ""
+            Return True
         End Function
 
         Public Function iDClass_LerUsuario671(ByRef cpf As Long, ByRef nome As String, ByRef matricula As Long, ByRef senha As Integer, ByRef salt As String, ByRef admin As UInteger, ByRef cartao As UInteger, ByRef existe As Boolean, ByRef cartoes As String()) As Boolean
@@ -67,7 +69,7 @@ Namespace Controlid
         End Function
 
         Public Function iDClassFacial_LerDadosUsuario(cpf As Long, ByRef nome As String, ByRef matricula As Long, ByRef senha As Integer, ByRef salt As String, ByRef admin As UInteger, ByRef cartao As UInteger, ByRef ativo As Boolean, ByRef tamanho As Integer) As Boolean
-            If Not usuarios.ContainsKey(cpf) Then Return False
+            If iDClassSession = "" OrElse Not usuarios.ContainsKey(cpf) Then Return False
             nome = usuarios(cpf).Nome
             matricula = usuarios(cpf).Matricula
             ativo = True
@@ -75,13 +77,13 @@ Namespace Controlid
         End Function
 
         Public Function iDClassFacial_ResgatarImagem(cpf As Long, ByRef imagem As Byte(), ByRef existe As Boolean) As Boolean
-            existe = usuarios.ContainsKey(cpf) AndAlso usuarios(cpf).Foto IsNot Nothing
+            existe = iDClassSession <> "" AndAlso usuarios.ContainsKey(cpf) AndAlso usuarios(cpf).Foto IsNot Nothing
             imagem = If(existe, usuarios(cpf).Foto, Nothing)
             Return existe
         End Function
 
         Public Function iDClassFacial_CadastrarImagem(cpf As Long, imagem As Byte(), quantidade As Integer, ByRef informacao As String, sobrepor As Boolean) As Boolean
-            If Not usuarios.ContainsKey(cpf) Then
+            If iDClassSession = "" OrElse Not usuarios.ContainsKey(cpf) Then
                 informacao = "Usuário não cadastrado: " & cpf
                 Return False
             End If
@@ -91,7 +93,7 @@ Namespace Controlid
         End Function
 
         Public Function iDClassFacial_RemoverImagem(cpf As Long) As Boolean
-            If Not usuarios.ContainsKey(cpf) OrElse usuarios(cpf).Foto Is Nothing Then Return False
+            If iDClassSession = "" OrElse Not usuarios.ContainsKey(cpf) OrElse usuarios(cpf).Foto Is Nothing Then Return False
             usuarios(cpf).Foto = Nothing
             LastLog = "Foto removida: " & cpf
             Return True
