@@ -73,7 +73,7 @@ case "${1:-}" in
     dotnet test tests/AcessoRemoto.Tests --nologo --no-build | tee /tmp/acessoremoto-test.log
     sed -nE 's/.*Failed: +([0-9]+), Passed: +([0-9]+).*/\2 passed, \1 failed/p' /tmp/acessoremoto-test.log ;;
   start)
-    install; services; build src/AcessoRemoto.vbproj >/dev/null
+    install; services; build src/AcessoRemoto.vbproj
     mkdir -p "$RUN/Foto" "$RUN/Boleto Internet"
     cd "$RUN" && exec mono AcessoRemoto.exe "${2:-}" ;;
   *) echo "usage: $0 test | start \"<command>\"" >&2; exit 2 ;;
