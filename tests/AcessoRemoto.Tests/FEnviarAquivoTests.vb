@@ -1,5 +1,6 @@
 ''' <summary>FEnviarAquivo's five jobs, through the window as a proc_midalix command shows it.</summary>
 Public Class FEnviarAquivoTests
+    Implements IDisposable
     Private Const Comando As String = "proc_midalix|x|x|x|adm|x"
     Private ReadOnly janela As New Janela()
     Private ReadOnly lista As String = Path.Combine(janela.Pasta, "Boleto Internet", "proc_midalix.txt")
@@ -79,5 +80,8 @@ Public Class FEnviarAquivoTests
         File.Delete(Path.Combine(Janela.Programa, "SISFOR.log"))
         janela.Rodar(Comando, "clique:Button1")
         Assert.Equal(Comando, Janela.Esperar(Path.Combine(Janela.Programa, "SISFOR.log")).Trim())
+    End Sub
+    Public Sub Dispose() Implements IDisposable.Dispose
+        janela.Dispose()
     End Sub
 End Class

@@ -1,5 +1,6 @@
 ''' <summary>FRelogio's clock jobs, through the window as a relogio_rep command shows it, with the stand-in clock.</summary>
 Public Class FRelogioTests
+    Implements IDisposable
     Private Const Comando As String = "relogio_rep|x|x|x|adm|x"
     Private Const Ler As String = "valor:cbo_funcao_coletor=Ler dados dos Funcionários que estão no Coletor"
     Private ReadOnly janela As New Janela()
@@ -127,5 +128,9 @@ Public Class FRelogioTests
         Assert.Contains("MSG: adm! Atenção! Selecione um Funcionário", saida)
         Assert.Contains("MSG: adm! Atenção! Erro:105 - Não existe Sessão logada com o Coletor", saida)
         Assert.Contains("MSG: adm! Atenção! Erro:106 - Não existe Dados", saida)
+    End Sub
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Janela.Banco("delete from tb_funcionario where tb_funcionario_codigo in (9101, 9102, 9103)")
+        Janela.Banco("delete from tb_confrelogio where tb_confrelogio_codigo = 902")
     End Sub
 End Class

@@ -1,12 +1,14 @@
 Public Class InicioTests
     <Fact>
     Public Sub ProcMidalixAbreBancoLeEmpresaEMostraJanela()
-        Dim janela As New Janela()
-        janela.Navegador()
-        Dim saida = janela.Rodar("proc_midalix|x|x|x|adm|x", "mostra:FEnviarAquivo", "global:g_abriu_db", "global:g_navegador", "global:g_ccustog_usuario")
+        Dim saida As String
+        Using janela As New Janela()
+            janela.Navegador()
+            saida = janela.Rodar("proc_midalix|x|x|x|adm|x", "mostra:FEnviarAquivo", "global:g_abriu_db", "global:g_navegador", "global:g_ccustog_usuario")
+            Assert.Contains("g_navegador: " & Path.Combine(janela.Pasta, "navegador.sh"), saida)
+        End Using
         Assert.Contains("FEnviarAquivo: Enviar Arquivos para Internet", saida)
         Assert.Contains("g_abriu_db: sim", saida)
-        Assert.Contains("g_navegador: " & Path.Combine(janela.Pasta, "navegador.sh"), saida)
         Assert.Contains("g_ccustog_usuario: 'Escritório'", saida)
     End Sub
 

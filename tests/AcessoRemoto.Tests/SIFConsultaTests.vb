@@ -1,5 +1,6 @@
 ''' <summary>SIFConsulta as a caller opens it: the kind in g_tela_consulta, shown as a dialog.</summary>
 Public Class SIFConsultaTests
+    Implements IDisposable
     Private Const Comando As String = "proc_midalix|x|x|x|adm|x"
     Private ReadOnly janela As New Janela()
 
@@ -62,5 +63,10 @@ Public Class SIFConsultaTests
         Dim arquivo = Janela.Esperar(registro).Trim()
         Assert.EndsWith("sifconsulta.txt", arquivo)
         Assert.Contains("Entrada", File.ReadAllText(arquivo.Replace("\", "/")))
+    End Sub
+    Public Sub Dispose() Implements IDisposable.Dispose
+        janela.Dispose()
+        Janela.Banco("delete from tb_funcionario where tb_funcionario_codigo in (9001, 9002)")
+        Janela.Banco("delete from tb_confrelogio where tb_confrelogio_codigo = 901")
     End Sub
 End Class
