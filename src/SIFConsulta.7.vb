@@ -69,7 +69,7 @@ Partial Public Class SIFConsulta
 
         If chk_gerar_arquivo.Checked = False Then Exit Sub
 
-        w_internet_aqr = g_path_aplicacao & "\sifconsulta.txt"
+        w_internet_aqr = IO.Path.Combine(g_path_aplicacao, "sifconsulta.txt")
         w_num_arq_input = FreeFile()
         FileOpen(w_num_arq_input, w_internet_aqr, OpenMode.Output)
         PrintLine(w_num_arq_input, Me.Text)

@@ -62,7 +62,7 @@ Public Class SIFConsultaTests
         Dim saida = janela.Rodar(Comando, "consulta:coletor", "clique:chk_gerar_arquivo", "clique:cmd_sair")
         Dim arquivo = Janela.Esperar(registro).Trim()
         Assert.EndsWith("sifconsulta.txt", arquivo)
-        Assert.Contains("Entrada", File.ReadAllText(arquivo.Replace("\", "/")))
+        Assert.Contains("Entrada", File.ReadAllText(arquivo))
     End Sub
     Public Sub Dispose() Implements IDisposable.Dispose
         janela.Dispose()
