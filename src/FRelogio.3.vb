@@ -74,6 +74,11 @@ Partial Public Class FRelogio
         Return cmd.Execute()
     End Function
 
+    ''' <summary>The employee with this code: code, name, CPF and PIS.</summary>
+    Private Function f_funcionario(ByVal p_codigo As String) As ADODB.Recordset
+        Return f_sql_parametros("select tb_funcionario_codigo, tb_funcionario_nome, tb_funcionario_cpf, tb_funcionario_pis from tb_funcionario where tb_funcionario_codigo = ?", Val(p_codigo))
+    End Function
+
     ''' <summary>
     ''' The employee's record as rep_202 reads it: code|name|CPF, or code|name|PIS|CPF for AFD2021;
     ''' "" when there is no such employee.
@@ -81,7 +86,7 @@ Partial Public Class FRelogio
     Private Function rec_func(ByVal p_codigo As String) As String
         Dim rs As ADODB.Recordset
         rec_func = ""
-        rs = f_sql_parametros("select tb_funcionario_codigo, tb_funcionario_nome, tb_funcionario_cpf, tb_funcionario_pis from tb_funcionario where tb_funcionario_codigo = ?", Val(p_codigo))
+        rs = f_funcionario(p_codigo)
         If rs.EOF = False Then
             rec_func = rs.Fields("tb_funcionario_codigo").Value & "|" & f_Null(rs.Fields("tb_funcionario_nome").Value) & "|"
             If w_tipo_afd = "AFD2021" Then rec_func = rec_func & f_Null(rs.Fields("tb_funcionario_pis").Value) & "|"
@@ -244,7 +249,7 @@ trata_erro:
         SIFConsulta.ShowDialog()
         SIFConsulta.Dispose()
         If f_Null(xx) = "" Then Exit Sub
-        rs = f_sql_parametros("select tb_funcionario_codigo, tb_funcionario_nome, tb_funcionario_cpf, tb_funcionario_pis from tb_funcionario where tb_funcionario_codigo = ?", Val(piece(xx, 1, Chr(9))))
+        rs = f_funcionario(piece(xx, 1, Chr(9)))
         If rs.EOF = False Then
             txt_tb_funcionario_codigo.Text = rs.Fields("tb_funcionario_codigo").Value
             txt_tb_funcionario_nome.Text = f_Null(rs.Fields("tb_funcionario_nome").Value)
