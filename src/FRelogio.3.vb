@@ -95,11 +95,6 @@ Partial Public Class FRelogio
         rs.Close()
     End Function
 
-    ''' <summary>The photo file of an employee, in the Foto folder beside the database.</summary>
-    Private Function f_arquivo_foto(ByVal p_codigo As String) As String
-        Return Mid(g_ender_nome_db, 1, Len(g_ender_nome_db) - InStr(1, StrReverse(g_ender_nome_db), "\")) & "\Foto\sisfoto_" & p_codigo & ".jpg"
-    End Function
-
     ''' <summary>Connects to the chosen clock, with its tb_confrelogio settings, when there is no session.</summary>
     Private Sub conectar_coletor()
         Dim rs As ADODB.Recordset
@@ -174,7 +169,7 @@ trata_erro:
     Private Function copiar_fotos() As String
         Dim rs As ADODB.Recordset
         Dim w_lidas, w_gravadas As Integer
-        Dim w_codigo, w_arquivo, w_ret As String
+        Dim w_codigo, w_arquivo As String
 
         rs = f_sql_parametros("select tb_funcionario_codigo, tb_funcionario_cpf from tb_funcionario where tb_empresa_codigo = ? and tb_funcionario_cpf <> '' order by tb_funcionario_codigo", g_empresa)
         Do While rs.EOF = False
@@ -184,7 +179,7 @@ trata_erro:
             lab_codigo.Text = "Código..........: " & w_codigo
             PictureBox1.Image = Nothing
             If w_mostrar_foto = "Foto do Coletor para Pasta Foto" Then
-                w_ret = rep_204(rs.Fields("tb_funcionario_cpf").Value)
+                rep_204(rs.Fields("tb_funcionario_cpf").Value)
                 If PictureBox1.Image IsNot Nothing Then
                     PictureBox1.Image.Save(Replace(w_arquivo, "\", "/"))
                     w_gravadas = w_gravadas + 1

@@ -547,4 +547,11 @@ Trata_Erro:
     End Function
 
 
+    ''' <summary>
+    ''' The photo file of an employee, in the Foto folder beside the database (FRelogio, frmcamera).
+    ''' </summary>
+    Function f_arquivo_foto(ByVal p_codigo As String) As String
+        Return Mid(g_ender_nome_db, 1, Len(g_ender_nome_db) - InStr(1, StrReverse(g_ender_nome_db), "\")) & "\Foto\sisfoto_" & p_codigo & ".jpg"
+    End Function
+
 End Module

@@ -33,9 +33,9 @@ Public Class frmcamera
 
     Private Sub cmd_capturar_Click(sender As Object, e As EventArgs) Handles cmd_capturar.Click
         Dim w_arquivo As String
-        ' The Foto folder beside the database, as FRelogio finds it. Image.Save does not go through
-        ' Mono's MONO_IOMAP, so it gets the path with "/" (Windows takes it too).
-        w_arquivo = Mid(g_ender_nome_db, 1, Len(g_ender_nome_db) - InStr(1, StrReverse(g_ender_nome_db), "\")) & "\Foto\sisfoto_" & xx & ".jpg"
+        ' Image.Save does not go through Mono's MONO_IOMAP, so it gets the path with "/" (Windows
+        ' takes it too).
+        w_arquivo = f_arquivo_foto(xx)
         pic_camera.Image.Save(Replace(w_arquivo, "\", "/"), Imaging.ImageFormat.Jpeg)
         Me.Close()
     End Sub
