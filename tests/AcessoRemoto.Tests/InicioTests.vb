@@ -13,6 +13,14 @@ Public Class InicioTests
     End Sub
 
     <Fact>
+    Public Sub RelogioRep3LeOIniDeBinEMostraJanela()
+        Dim saida = New Janela().Rodar("relogio_rep3|x|x|x|adm|x", "mostra:FRelogio", "global:g_nome_ini", "global:g_abriu_db")
+        Assert.Contains("FRelogio: Comunicação com os Coletores", saida)
+        Assert.Matches("g_nome_ini: .*\\bin\\sisfor.ini", saida)
+        Assert.Contains("g_abriu_db: sim", saida)
+    End Sub
+
+    <Fact>
     Public Sub BancoQueNaoAbreMostraAMensagemDoProgramaESai()
         Dim janela As New Janela()
         File.WriteAllText(Path.Combine(janela.Pasta, "multsis.ini"), "access" & vbLf & ".\sisfor.mdb" & vbLf)

@@ -15,7 +15,8 @@ Public Class Janela
     Public Sub New()
         Directory.CreateDirectory(Path.Combine(Pasta, "Foto"))
         Directory.CreateDirectory(Path.Combine(Pasta, "Boleto Internet"))
-        For Each ini In {"multsis.ini", "sisfor.ini"}
+        Directory.CreateDirectory(Path.Combine(Pasta, "bin"))
+        For Each ini In {"multsis.ini", "sisfor.ini", Path.Combine("bin", "sisfor.ini")}
             File.Copy(Path.Combine(Programa, ini), Path.Combine(Pasta, ini))
         Next
     End Sub
