@@ -149,6 +149,7 @@ Partial Public Class FRelogio
                     w_ret = rep_203()
                     If w_ret = "" Then w_ret = "Funcionários Lidos do Coletor: " & list_dado_usuario.Items.Count
                 End If
+                If cbo_funcao_coletor.Text = frm_gravar_grupo_funcionarios_no_coletor.Text Then w_ret = gravar_grupo()
         End Select
 
 mostra:
@@ -226,6 +227,32 @@ trata_erro:
         rs.Close()
         lab_qtd.Text = "Qtde Funcionários: " & list_gravar_grupo.Items.Count
         ver_se_esta_no_coletor = "Ver se esta no Coletor: " & list_gravar_grupo.Items.Count & " funcionários"
+    End Function
+
+    ''' <summary>
+    ''' Writes each checked row of list_gravar_grupo (the employee code is its fifth field) to the
+    ''' clock with rep_202, then lists the group again.
+    ''' </summary>
+    Private Function gravar_grupo() As String
+        Dim rs As ADODB.Recordset
+        Dim w_ret, w_codigo As String
+        Dim w_gravados As Integer
+
+        w_codigo = txt_tb_funcionario_codigo.Text
+        For Each w_linha In list_gravar_grupo.CheckedItems
+            rs = f_funcionario(piece(w_linha, 5, vbTab))
+            If rs.EOF = False Then
+                ' rep_202 reads the employee from txt_tb_funcionario_codigo.
+                txt_tb_funcionario_codigo.Text = rs.Fields("tb_funcionario_codigo").Value
+                w_ret = rep_202(f_Null(rs.Fields("tb_funcionario_cpf").Value))
+                Listar(w_ret)
+                If w_ret = "Funcionário Gravado no Coletor...OK" Then w_gravados = w_gravados + 1
+            End If
+            rs.Close()
+        Next
+        txt_tb_funcionario_codigo.Text = w_codigo
+        ver_se_esta_no_coletor()
+        gravar_grupo = "Funcionários Gravados no Coletor: " & w_gravados
     End Function
 
     Private Sub cmd_con_coletor_Click(sender As Object, e As EventArgs) Handles cmd_con_coletor.Click

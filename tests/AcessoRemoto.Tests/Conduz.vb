@@ -3,6 +3,7 @@
 ''' works its windows with the steps in ACESSOREMOTO_PASSOS, one a line:
 '''   clique:controle  duplo:controle  tecla:controle=Enter  valor:controle=texto
 '''   mostra:controle  global:variavel  resposta:Yes|No|OK|Cancel  fecha  consulta:tipo|parametros
+'''   marca:lista=texto (checks the rows of a CheckedListBox that hold the text)
 ''' Each message box is written as "MSG: texto"; one that asks is answered with the next resposta
 ''' (else OK).
 ''' When the steps are done it writes "FIM" and ends.
@@ -78,6 +79,11 @@ Module Conduz
             Case "tecla" : Chamar(controle, "OnKeyDown", New KeyEventArgs([Enum].Parse(GetType(Keys), valor)))
             Case "valor" : controle.Text = valor
             Case "fecha" : janela.Close()
+            Case "marca"
+                Dim lista = DirectCast(controle, CheckedListBox)
+                For i = 0 To lista.Items.Count - 1
+                    If CStr(lista.Items(i)).Contains(valor) Then lista.SetItemChecked(i, True)
+                Next
             Case "consulta"
                 ' As FRelogio opens it: the kind in g_tela_consulta, the form as a dialog, the row in xx.
                 AcessoRemoto.Module1.g_tela_consulta = resto

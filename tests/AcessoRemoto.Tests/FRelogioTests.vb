@@ -89,13 +89,19 @@ Public Class FRelogioTests
     End Sub
 
     <Fact>
-    Public Sub VerSeFuncionarioEFotoEstaoNoColetor()
+    Public Sub VerSeFuncionarioEFotoEstaoNoColetorEGravaOsMarcados()
         File.Copy(Path.Combine(Janela.Programa, "foto.jpg"), Path.Combine(janela.Pasta, "Foto", "sisfoto_9103.jpg"))
         Dim saida = Rodar(Funcionario("9103", "3").Concat({"clique:cmd_salvar", "valor:cbo_funcao_coletor=Gravar Grupo de Funcionários no Coletor",
-                          "valor:cbo_tb_usuarioccusto=Escritório", "clique:cmd_esta_no_coletor", "mostra:list_gravar_grupo"}).ToArray())
-        Assert.Contains("list_gravar_grupo[" , saida)
-        Assert.Contains(": 902" & vbTab & "Sim" & vbTab & "Não" & vbTab & "Sim" & vbTab & "9103" & vbTab & "ANA TESTE", saida)
-        Assert.Contains(": 902" & vbTab & "Não" & vbTab & "Não" & vbTab & "Não" & vbTab & "9101" & vbTab & "CARLOS TESTE", saida)
+                          "valor:cbo_tb_usuarioccusto=Escritório", "clique:cmd_esta_no_coletor", "mostra:list_gravar_grupo",
+                          "marca:list_gravar_grupo=CARLOS TESTE", "marca:list_gravar_grupo=BETO TESTE", "marca:list_gravar_grupo=ANA TESTE",
+                          "clique:cmd_salvar", "mostra:list_gravar_grupo", "mostra:List1"}).ToArray())
+        Dim listas = saida.Split({"list_gravar_grupo: "}, StringSplitOptions.None)
+        Assert.Contains(": 902" & vbTab & "Sim" & vbTab & "Não" & vbTab & "Sim" & vbTab & "9103" & vbTab & "ANA TESTE", listas(1))
+        Assert.Contains(": 902" & vbTab & "Não" & vbTab & "Não" & vbTab & "Não" & vbTab & "9101" & vbTab & "CARLOS TESTE", listas(1))
+        Assert.Contains(": 902" & vbTab & "Sim" & vbTab & "Não" & vbTab & "Não" & vbTab & "9101" & vbTab & "CARLOS TESTE", listas(2))
+        Assert.Contains(": 902" & vbTab & "Sim" & vbTab & "Não" & vbTab & "Não" & vbTab & "9102" & vbTab & "BETO TESTE", listas(2))
+        Assert.Contains(": Atenção! ERRO: Funcionário já está Gravado no Coletor.", listas(2))
+        Assert.Contains(": Funcionários Gravados no Coletor: 2", listas(2))
     End Sub
 
     <Fact>
