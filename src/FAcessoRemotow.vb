@@ -3,15 +3,6 @@
 ''' beside the program (setarq).
 ''' </summary>
 Public Class FAcessoRemotow
-    Inherits System.Windows.Forms.Form
-
-    Friend WithEvents List1 As New System.Windows.Forms.ListBox With {.Name = "List1", .Dock = DockStyle.Fill}
-
-    Public Sub New()
-        Me.Text = "Acesso Remoto"
-        Me.Controls.Add(List1)
-    End Sub
-
     Public Sub lis(ByVal p_texto As String)
         List1.Items.Add(p_texto)
     End Sub

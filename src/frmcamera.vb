@@ -3,20 +3,7 @@
 ''' code that FRelogio puts in xx.
 ''' </summary>
 Public Class frmcamera
-    Inherits System.Windows.Forms.Form
-
-    Friend WithEvents pic_camera As New PictureBox With {.Name = "pic_camera", .Location = New Point(10, 10), .Size = New Size(320, 240), .SizeMode = PictureBoxSizeMode.StretchImage}
-    Friend WithEvents cmd_capturar As New Button With {.Name = "cmd_capturar", .Text = "Capturar", .Location = New Point(10, 260), .Size = New Size(100, 30)}
-    Friend WithEvents tmr_camera As New Timer With {.Interval = 200}
     Private ReadOnly camera As New Webcam.Camera
-
-    Public Sub New()
-        Me.Name = "frmcamera"
-        Me.Text = "Tirar uma Foto"
-        Me.ClientSize = New Size(340, 300)
-        Me.Controls.Add(pic_camera)
-        Me.Controls.Add(cmd_capturar)
-    End Sub
 
     Private Sub frmcamera_Load(sender As Object, e As EventArgs) Handles Me.Load
         pic_camera.Image = camera.Quadro()

@@ -1,0 +1,41 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class FAcessoRemotoiw
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.cbo_id_remoto = New System.Windows.Forms.ComboBox()
+        Me.SuspendLayout()
+        '
+        'cbo_id_remoto
+        '
+        Me.cbo_id_remoto.Name = "cbo_id_remoto"
+        '
+        'FAcessoRemotoiw
+        '
+        Me.Controls.Add(Me.cbo_id_remoto)
+        Me.Name = "FAcessoRemotoiw"
+        Me.Text = "Acesso Remoto"
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents cbo_id_remoto As System.Windows.Forms.ComboBox
+End Class
