@@ -9,7 +9,7 @@ Public Class FRelogioTests
         Janela.Banco("replace into tb_confrelogio values (902, 'Teste', 'iDFace', '9', '127.0.0.1|admin|admin||80', 1, '1')")
         Janela.Banco("delete from tb_parametro where tb_ccustog_nome = '_parm_consulta' and tb_parametro_nome = 'adm'")
         Janela.Banco("replace into tb_funcionario (tb_funcionario_codigo, tb_funcionario_nome, tb_empresa_codigo, tb_centrocusto_codigo, tb_funcionario_cpf, tb_funcionario_pis, tb_funcionario_ativo) values " &
-                     "(9101, 'CARLOS TESTE', 1, 10, '1', 'P1', '1'), (9102, 'BETO TESTE', 1, 10, '2', 'P2', '1'), (9103, 'ANA TESTE', 1, 10, '3', 'P3', '1')")
+                     "(9101, 'CARLOS TESTE', 1, 10, '1', 'P1', '1'), (9102, 'BETO TESTE', 1, 10, '2', 'P2', '1'), (9103, 'BEATRIZ TESTE', 1, 10, '3', 'P3', '1')")
     End Sub
 
     ''' <summary>Steps that pick clock 902 and type an employee's code and CPF.</summary>
@@ -57,7 +57,7 @@ Public Class FRelogioTests
         Assert.Equal("1,2,3", ordem(1))
         Assert.Equal("3,2,1", ordem(2))
         Assert.Equal("1,2,3", ordem(3))
-        Assert.Matches("list_dado_usuario\[0\]: 3\t\s+ANA TESTE\t\s+9103", listas(2))
+        Assert.Matches("list_dado_usuario\[0\]: 3\t\s+BEATRIZ TESTE\t\s+9103", listas(2))
     End Sub
 
     <Fact>
@@ -93,10 +93,10 @@ Public Class FRelogioTests
         File.Copy(Path.Combine(Janela.Programa, "foto.jpg"), Path.Combine(janela.Pasta, "Foto", "sisfoto_9103.jpg"))
         Dim saida = Rodar(Funcionario("9103", "3").Concat({"clique:cmd_salvar", "valor:cbo_funcao_coletor=Gravar Grupo de Funcionários no Coletor",
                           "valor:cbo_tb_usuarioccusto=Escritório", "clique:cmd_esta_no_coletor", "mostra:list_gravar_grupo",
-                          "marca:list_gravar_grupo=CARLOS TESTE", "marca:list_gravar_grupo=BETO TESTE", "marca:list_gravar_grupo=ANA TESTE",
+                          "marca:list_gravar_grupo=CARLOS TESTE", "marca:list_gravar_grupo=BETO TESTE", "marca:list_gravar_grupo=BEATRIZ TESTE",
                           "clique:cmd_salvar", "mostra:list_gravar_grupo", "mostra:List1"}).ToArray())
         Dim listas = saida.Split({"list_gravar_grupo: "}, StringSplitOptions.None)
-        Assert.Contains(": 902" & vbTab & "Sim" & vbTab & "Não" & vbTab & "Sim" & vbTab & "9103" & vbTab & "ANA TESTE", listas(1))
+        Assert.Contains(": 902" & vbTab & "Sim" & vbTab & "Não" & vbTab & "Sim" & vbTab & "9103" & vbTab & "BEATRIZ TESTE", listas(1))
         Assert.Contains(": 902" & vbTab & "Não" & vbTab & "Não" & vbTab & "Não" & vbTab & "9101" & vbTab & "CARLOS TESTE", listas(1))
         Assert.Contains(": 902" & vbTab & "Sim" & vbTab & "Não" & vbTab & "Não" & vbTab & "9101" & vbTab & "CARLOS TESTE", listas(2))
         Assert.Contains(": 902" & vbTab & "Sim" & vbTab & "Não" & vbTab & "Não" & vbTab & "9102" & vbTab & "BETO TESTE", listas(2))
