@@ -360,7 +360,7 @@ err_:
         'file to add
         Dim nome_arquivo As String = "D:\_zclientes\sisfor.mdb"
 
-        System.IO.Compression.ZipFile.Open(pathToZipFile, System.IO.Compression.ZipArchiveMode.Update)
+        System.IO.Compression.ZipFile.Open(pathToZipFile, System.IO.Compression.ZipArchiveMode.Update).Dispose()
 
         pathToZipFile = "C:\temp\a.zip"
 
@@ -372,13 +372,10 @@ err_:
 
         Dim objReader
 
-        objReader = CreateObject("System.IO.FileStream")
+        objReader = New System.IO.FileStream(pathToZipFile, System.IO.FileMode.Open, System.IO.FileAccess.ReadWrite)
 
-        objReader.Open(pathToZipFile, System.IO.FileMode.Open, System.IO.FileAccess.Write)
-
-        Dim archive = CreateObject("System.IO.Compression.ZipArchive", objReader)
-        archive.Mode = 1 ' ZipArchiveMode.Update
-        CreateObject("System.IO.Compression.ZipFileExtensions").CreateEntryFromFile(archive, fileToAddy, "newfile.txt")
+        Dim archive = New System.IO.Compression.ZipArchive(objReader, System.IO.Compression.ZipArchiveMode.Update)
+        System.IO.Compression.ZipFileExtensions.CreateEntryFromFile(archive, fileToAddy, "newfile.txt")
         archive.Dispose()
         objReader.Close()
 
@@ -421,7 +418,7 @@ err_:
             'faz um loop por cada arquivo e junta os nomes
             While Not reader.EndOfStream
                 Dim name As String = reader.ReadLine
-                s = s & name
+                s = s & name & vbCrLf
             End While
             MsgBox("sx=" & s)
 
