@@ -929,12 +929,14 @@ Partial Public Class SIFConsulta
                 w_num_aux = ""
                 w_num_aux = w_num_aux & f_tam(Rst_query.Fields(0).Value, 11, "e")
                 w_num_aux = w_num_aux & f_tam(Rst_query.Fields(1).Value, 35, "e")
+                ' The RG is field 3 and the telephone (interface2) field 2 of this kind's select.
+                w_num_aux = w_num_aux & f_tam(f_Null(Rst_query.Fields(3).Value), 10, "e")
                 If chk_fun.Checked = True Then
                     w_num_aux = w_num_aux & f_tam(f_Null(Rst_query.Fields(2).Value), 15, "e")
                 End If
 
                 If g_acesso = "acesso" Then
-                    w_num_aux = w_num_aux & f_tam(f_Null(Rst_query.Fields(3).Value), 10, "e")
+                    w_num_aux = w_num_aux & f_tam(f_Null(Rst_query.Fields(2).Value), 10, "e")
                 End If
                 List1.Items.Add(w_num_aux)
 

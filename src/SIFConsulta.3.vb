@@ -40,7 +40,7 @@ Partial Public Class SIFConsulta
             w_cab &= f_tam("Hor.Fim", 4, "c")
             w_cab &= f_tam("Bloq ou Liberação", 6, "c")
             w_cab &= f_tam("Dia da Semana", 15, "e")
-            w_alinha = "e|c|c|c|e|"
+            w_alinha = "e|e|e|c|c|e|"
         End If
         If l_tipo = "Tabela de Feriados" Then
             w_cab &= f_tam("Grupo de Coletores", 17, "e")
@@ -57,7 +57,7 @@ Partial Public Class SIFConsulta
             w_cab &= f_tam("Acionamento", 11, "e")
             w_cab &= f_tam("Dia da Semana", 12, "e")
             w_cab &= f_tam("Duração", 1, "e")
-            w_alinha = "e|e|c|e|e|e|"
+            w_alinha = "e|e|c|e|e|e|e|"
         End If
 
         If l_tipo = "Grupo Coletores de Acesso" Then

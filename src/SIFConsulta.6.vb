@@ -70,9 +70,10 @@ Partial Public Class SIFConsulta
                 End If
             End If
             If e.KeyCode = Keys.PageUp Then
+                e.Handled = True
                 ' PageUp jumps 16 rows but never lands above the first data row. PageDown moves
                 ' only one row.
-                If List1.SelectedIndex > 16 Then
+                If List1.SelectedIndex > 17 Then
                     List1.SelectedIndex = List1.SelectedIndex - 16
                 Else
                     List1.SelectedIndex = 2
@@ -172,6 +173,9 @@ Partial Public Class SIFConsulta
         If piece(w_tipo, 1, "|") = "funcionariorg" Then
             w_grupo = Trim(piece(List1.Text, 2, Chr(9)))
             w_registro = Trim(piece(List1.Text, 1, Chr(9)))
+        End If
+        If piece(w_tipo, 1, "|") = "funcionarioacesso" Then
+            w_cracha = Trim(piece(List1.Text, 2, Chr(9)))
         End If
 
         If piece(w_tipo, 1, "|") = "visitante" Or piece(w_tipo, 1, "|") = "visitanterg" Or piece(w_tipo, 1, "|") = "visitanteacesso" _

@@ -166,7 +166,7 @@ Partial Public Class SIFConsulta
             r_sql = r_sql + "    from  tb_usuarioccusto  "
             r_sql = r_sql + "   where  tb_usuario_usuario = '" & g_usuario & "'"
             If txt_pesquisa.Text <> "" Then
-                r_sql = r_sql + "   and   tb_usuarioccusto like '" & val_par1 & v_pesquisa & val_par2 & "'"
+                r_sql = r_sql + "   and   tb_ccustog_nome like '" & val_par1 & v_pesquisa & val_par2 & "'"
             End If
             r_sql = r_sql + " order by  tb_ccustog_nome"
         End If
@@ -201,6 +201,7 @@ Partial Public Class SIFConsulta
                         End If
                         If Val(parm3) < 9000 Then
                             r_sql = r_sql + "   and  a.tb_empresa_codigo in " & Fg_grupo_empresa()
+                            vfunc = filtro_para_banco("1", "", "", txt_tb_funcionario_codigo.Text, "")
                             If vfunc <> "" Then
                                 If g_tipo_acesso <> "condominio" Then
                                     r_sql = r_sql + "     and  b.tb_funcionario_codigo in (" & vfunc & ")"

@@ -57,6 +57,17 @@ Public Class SIFConsultaTests
     End Sub
 
     <Fact>
+    Public Sub TodosOsFuncionariosGrupoEAcessoListamEMostramAFoto()
+        File.Copy(Path.Combine(Janela.Programa, "foto.jpg"), Path.Combine(janela.Pasta, "Foto", "sisfoto_9001.jpg"))
+        Dim saida = janela.Rodar(Comando, "consulta:funcionarioTODOS", "valor:txt_pesquisa=ANA TESTE", "clique:cmd_pesquisar", "mostra:List1", "clique:cmd_sair",
+                                 "consulta:Grupo C.Custo", "valor:txt_pesquisa=Escritório", "clique:cmd_pesquisar", "mostra:List1", "clique:cmd_sair",
+                                 "consulta:funcionarioacesso", "valor:txt_pesquisa=ANA TESTE", "clique:cmd_pesquisar", "tecla:List1=Down", "mostra:Picture1", "clique:cmd_sair")
+        Assert.Matches("List1\[\d+\]: 9001\s+\tANA TESTE\s+\tRG9001", saida)
+        Assert.Matches("List1\[\d+\]: Escritório", saida)
+        Assert.Contains("Picture1.Image: True", saida)
+    End Sub
+
+    <Fact>
     Public Sub GerarRelacaoEscreveAsLinhasEAbreONavegador()
         Dim registro = janela.Navegador()
         Dim saida = janela.Rodar(Comando, "consulta:coletor", "clique:chk_gerar_arquivo", "clique:cmd_sair")
