@@ -37,6 +37,8 @@ Partial Module Module1
         If InStr(1, g_path, "\bin\Debug", vbBinaryCompare) > 0 Then
             If Mid(g_path, Len(g_path) - 9, 10) = "\bin\Debug" Then
                 g_path = Replace(g_path, "\bin\Debug", "\", 1, -1, vbBinaryCompare)
+            Else
+                g_path = g_path + "\"
             End If
         Else
             g_path = g_path + "\"
@@ -213,7 +215,7 @@ Partial Module Module1
         vbSizePointer = Cursors.SizeAll
 
         ' The entry format is "virtual-key code|SendKeys token|label". Entries 1 and 8 have no
-        ' fields, and F13 to F16 have an empty code. g_tecla must already be sized to at least 43
+        ' fields, and F13 to F16 have an empty code. g_tecla must already be sized to at least 44
         ' entries, since it is not redimensioned here.
         g_tecla(0) = "8|{BS}|BACKSPACE"
         g_tecla(1) = "QUEBRA QUEBRA DE {}"
@@ -258,7 +260,7 @@ Partial Module Module1
         g_tecla(40) = "16|+|SHIFT "
         g_tecla(41) = "17|^|CTRL "
         g_tecla(42) = "18|%|ALT "
-        g_tecla(42) = "19|{BREAK}|BREAK "
+        g_tecla(43) = "19|{BREAK}|BREAK "
     End Sub
 
     Sub parametro_de_abertura()

@@ -263,8 +263,8 @@ xError:
         Dim i As Long
         i = GetTickCount
 
-        Do While i + (5000) > GetTickCount
-            Exit Sub
+        Do While i + (p_temp * 1000) > GetTickCount
+            Application.DoEvents()
         Loop
 
     End Sub
@@ -504,6 +504,7 @@ xError:
             ' An unknown employee shows a message and returns "".
             If w.EOF = True Then
                 MsgBox("Erro na funcão do sistema um_parm_rec recupera funcionário=" & l_func)
+                w.Close()
                 GoTo x999
             End If
 

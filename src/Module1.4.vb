@@ -270,7 +270,7 @@ erro:
     Public Sub Sg_MousePointer_modulo(ByVal p_pointer As Cursor)
         ' The cursor changes only while g_frm_no_ar is set.
         If g_frm_no_ar <> "" Then
-            If f_Null(Form.ActiveForm.Name) <> "" Then
+            If Not Form.ActiveForm Is Nothing AndAlso f_Null(Form.ActiveForm.Name) <> "" Then
                 Form.ActiveForm.Cursor = p_pointer
             End If
         End If
@@ -362,9 +362,9 @@ erro:
             inc_param = ""
             pos = 1
             linha = 0
-            ' Reading runs until a line equal to "[FIM]", so the file must contain one. Lines
+            ' Reading runs until a line equal to "[FIM]" or past the file's last line. Lines
             ' before the first section header are ignored.
-            While piece(strconfig_ini, pos, Chr(13) & Chr(10)) <> "[FIM]"
+            While piece(strconfig_ini, pos, Chr(13) & Chr(10)) <> "[FIM]" And pos <= UBound(Split(strconfig_ini, Chr(13) & Chr(10))) + 1
                 param = piece(strconfig_ini, pos, Chr(13) & Chr(10))
                 If Mid(param, 1, 1) = "[" Then
                     inc_param = piece(strconfig_ini, pos, Chr(13) & Chr(10))
@@ -420,7 +420,8 @@ erro:
 
 
     Private Sub acerta_id_remoto()
-        Dim LinTeste, ColTeste, tamanho1, tamanho2, LaçoLinha, LaçoCol As Integer
+        Dim LinTeste As Long
+        Dim ColTeste, tamanho1, tamanho2, LaçoLinha, LaçoCol As Integer
         Dim palavra1, palavra2, Str, id_remoto As String
         Str = ""
         id_remoto = FAcessoRemotoiw.cbo_id_remoto.Text
@@ -441,9 +442,9 @@ erro:
         LaçoLinha = 0
         Do While gt(0, LaçoLinha) <> ""
             'testa id remoto
-            LinTeste = CInt(Val(gt(0, LaçoLinha)))
+            LinTeste = CLng(Val(gt(0, LaçoLinha)))
             palavra1 = Trim(Replace$(gt(0, LaçoLinha), CStr(LinTeste), ""))
-            LinTeste = CInt(Val(gt(0, LaçoLinha + 1)))
+            LinTeste = CLng(Val(gt(0, LaçoLinha + 1)))
             palavra2 = Trim(Replace$(gt(0, LaçoLinha + 1), CStr(LinTeste), ""))
             tamanho1 = Len(palavra1)
             LaçoCol = 1
@@ -456,9 +457,12 @@ erro:
                 If Asc(Mid(palavra1, LaçoCol, 1)) < Asc(Mid(palavra2, LaçoCol, 1)) Then
                     Exit Do
                 End If
-                Str = gt(0, LaçoLinha + 1)
-                gt(0, LaçoLinha + 1) = gt(0, LaçoLinha)
-                gt(0, LaçoLinha) = Str
+                If Asc(Mid(palavra1, LaçoCol, 1)) > Asc(Mid(palavra2, LaçoCol, 1)) Then
+                    Str = gt(0, LaçoLinha + 1)
+                    gt(0, LaçoLinha + 1) = gt(0, LaçoLinha)
+                    gt(0, LaçoLinha) = Str
+                    Exit Do
+                End If
                 LaçoCol = LaçoCol + 1
             Loop
             LaçoLinha = LaçoLinha + 1

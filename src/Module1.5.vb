@@ -111,6 +111,7 @@ Partial Module Module1
 
             End If
         End While
+        FileClose(fr)
         ' Only "access" builds a connection string. Any other base leaves it empty, so Open fails
         ' into erro_banco.
         If g_base = "access" Then
@@ -151,7 +152,7 @@ Partial Module Module1
 erro_banco:
         sql_carrega = ""
         If g_base = "access" Then
-
+            sql_carrega = "Atenção! Não foi possível estabelecer conexão com o banco de dados (access)" & Chr(13) & "Endereço : '" & g_ender_nome_db & "'" & Chr(13) & Chr(13) & "Erro: " & Err.Number & " - " & Err.Description
         Else
             ' For bases other than access, the message carries the support contact and the error
             ' number and text.
@@ -160,6 +161,7 @@ erro_banco:
             sql_carrega = sql_carrega & "Erro: " & Err.Number & " - " & Err.Description
 
         End If
+        FileClose(fr)
 
         If sql_carrega <> "" Then
             g_erro = "*erro*|" & sql_carrega

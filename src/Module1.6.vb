@@ -22,8 +22,9 @@ Partial Module Module1
 			Exit Function
 		End If
 		' Patterns without "/", "-" or "." go straight to Format, skipping the separator handling
-		' below.
+		' below. Without ":" an "m" is the month, as in "mmm" or "yymm".
 		If InStr(1, p_tipo, "/") = 0 AndAlso InStr(1, p_tipo, "-") = 0 AndAlso InStr(1, p_tipo, ".") = 0 Then
+			If InStr(1, p_tipo, ":") = 0 Then p_tipo = Replace(p_tipo, "m", "M")
 			Fg_rec_strg = Format(CDate(p_data), p_tipo)
 			Exit Function
 		End If
@@ -52,7 +53,7 @@ Partial Module Module1
 			Fg_rec_strg = Format(CDate(p_data), "dd" & sep & "MM" & sep & "yyyy HH:mm:ss")
 			Exit Function
 		ElseIf LCase(p_tipo) = LCase("yyyy/mm/dd HH:mm:ss") Then
-			Fg_rec_strg = Format(CDate(p_data), "yyyyMMdd_hhmmss")
+			Fg_rec_strg = Format(CDate(p_data), "yyyyMMdd_HHmmss")
 			Exit Function
 		ElseIf LCase(p_tipo) = LCase("dd/MM/yy ddd") Then
 			Fg_rec_strg = Format(CDate(p_data), "dd" & sep & "MM" & sep & "yy ddd")
@@ -85,7 +86,7 @@ Partial Module Module1
 			Fg_rec_strg = Format(CDate(p_data), "HH:mm")
 			Exit Function
 		ElseIf LCase(p_tipo) = LCase("mmm") Then
-			Fg_rec_strg = Format(CDate(p_data), "mmm")
+			Fg_rec_strg = Format(CDate(p_data), "MMM")
 			Exit Function
 		ElseIf LCase(p_tipo) = LCase("MMMM") Then
 			Fg_rec_strg = Format(CDate(p_data), "MMMM")
@@ -94,7 +95,7 @@ Partial Module Module1
 			Fg_rec_strg = Format(CDate(p_data), "yy")
 			Exit Function
 		ElseIf LCase(p_tipo) = LCase("yymm") Then
-			Fg_rec_strg = Format(CDate(p_data), "yymm")
+			Fg_rec_strg = Format(CDate(p_data), "yyMM")
 			Exit Function
 		ElseIf LCase(p_tipo) = LCase("yyyy") Then
 			Fg_rec_strg = Format(CDate(p_data), "yyyy")

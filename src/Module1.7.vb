@@ -152,7 +152,7 @@ Partial Module Module1
 		End If
 		' Groups digits in threes from the right. 1234567 gives "1.234.567".
 		If p_tipo = "###.###" Then
-			varr = Val(varr)
+			varr = Val(Replace(varr, ".", ""))
 			varr = Replace(varr, ",", "")
 			varr = Replace(varr, ".", "")
 			yy = varr

@@ -283,8 +283,9 @@ Partial Module Module1
         If Len(hr) <> 8 Then sai = "erro"
         If Mid(hr, 3, 1) <> ":" Then sai = "erro"
         If Mid(hr, 6, 1) <> ":" Then sai = "erro"
-        If (CDbl(Mid(hr, 1, 2)) > 23) Or (CDbl(Mid(hr, 4, 2)) > 59) Then sai = "erro"
-        If CDbl(Mid(hr, 7, 2)) > 59 Then sai = "erro"
+        If Not (IsNumeric(Mid(hr, 1, 2)) And IsNumeric(Mid(hr, 4, 2)) And IsNumeric(Mid(hr, 7, 2))) Then sai = "erro"
+        If sai = "" AndAlso ((CDbl(Mid(hr, 1, 2)) > 23) Or (CDbl(Mid(hr, 4, 2)) > 59)) Then sai = "erro"
+        If sai = "" AndAlso CDbl(Mid(hr, 7, 2)) > 59 Then sai = "erro"
         If sai <> "" Then
             g_erro = "digite a hora corretamente"
             Exit Function
@@ -345,6 +346,7 @@ Partial Module Module1
         If Len(hr) <> 5 Then sai = "erro"
         If Mid(hr, 3, 1) <> ":" Then sai = "erro"
         If (Val(Mid(hr, 1, 2)) > 23) Or (Val(Mid(hr, 4, 2)) > 59) Then sai = "erro maior que 23 ou 59"
+        If Not (IsNumeric(Mid(hr, 1, 2)) And IsNumeric(Mid(hr, 4, 2))) Then sai = "erro"
         If sai <> "" Then
             If sai = "erro maior que 23 ou 59" Then
                 g_erro = "Digite a hora corretamente: Hora menor que 24 e minutos menor que 60"
@@ -431,7 +433,7 @@ Partial Module Module1
         Exit Function
 
 sai:
-        rst.Close()
+        If Not rst Is Nothing Then rst.Close()
         rst = Nothing
         MsgBox("erro na rotina Fp_ccusto_usuario... na instalacao esta ok")
         On Error GoTo 0

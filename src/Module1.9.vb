@@ -88,7 +88,7 @@ Partial Module Module1
                 End If
             End If
 
-            If v_ssql = "" Then
+            If v_erro = "" Then
                 If InStr(1, ("," & g_ccusto_usuario & ","), ("," & v_tabela.Fields("tb_centrocusto_codigo").Value & ",")) = 0 Then
                     v_erro = " pertence ao seu centro de custo"
                 End If
@@ -221,7 +221,7 @@ saida:
             If InStr(1, v_ssql_timer, ",") = 0 Then
                 v_ssql_timer = "00"
             Else
-                v_ssql_timer = Mid(v_ssql_timer, (InStr(1, v_ssql_timer, ",") + 0.06666666666666667), 3)
+                v_ssql_timer = Mid(v_ssql_timer, (InStr(1, v_ssql_timer, ",") + 1), 3)
             End If
 
             '-----------------------------------------------

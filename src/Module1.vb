@@ -277,7 +277,7 @@ Partial Module Module1
                         Exit Sub
                         '-------------------  
                     Else
-                        p_value = client.DownloadString(g_site_workpage & "/a.asp?m=" & p_tipo & "|" & p_usuario & "|" & p_operador & "|" & g_versao & "|" & p_rede_local & "|" & p_senha & "|")
+                        p_value = client.DownloadString(g_site_workpage & "/a.asp?m=" & p_tipo & "|" & p_usuario & "|" & p_operador & "|" & g_versao & "|" & p_rede_local & "|" & Uri.EscapeDataString(p_senha) & "|")
                     End If
                 End If
 

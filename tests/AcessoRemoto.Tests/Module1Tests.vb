@@ -21,6 +21,20 @@ Public Class Module1Tests
         Assert.Equal("05/03/2026", Fg_rec_strg("5.3.2026", "dd/MM/yyyy"))
         Assert.Equal("21:05:07", Fg_rec_strg("15/12/2026 21:05:07", "HH:mm:ss"))
         Assert.Equal("", Fg_rec_strg(DBNull.Value, "dd/MM/yyyy"))
+        Assert.Equal("dez", Fg_rec_strg("15/12/2026 21:05:07", "mmm"))
+        Assert.Equal("2612", Fg_rec_strg("15/12/2026 21:05:07", "yymm"))
+        Assert.Equal("20261215_210507", Fg_rec_strg("15/12/2026 21:05:07", "yyyy/mm/dd HH:mm:ss"))
+    End Sub
+
+    <Fact>
+    Public Sub CriticaDeHoraRecusaLetrasETextoCurto()
+        Assert.Equal("09:30", f_critica_hora("930"))
+        Assert.Equal("", f_critica_hora("ab:cd"))
+        Assert.Equal("Digite a hora corretamente", g_erro)
+        Assert.Equal("", f_critica_hora_seg("12:3"))
+        Assert.Equal("", f_critica_hora_seg("ab:cd:ef"))
+        Assert.Equal("digite a hora corretamente", g_erro)
+        Assert.Equal("21:05:07", f_critica_hora_seg("21:05:07"))
     End Sub
 
     <Fact>
