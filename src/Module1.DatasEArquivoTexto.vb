@@ -1,5 +1,4 @@
 Imports System.IO
-Imports RepCid_dll
 
 Partial Module Module1
 

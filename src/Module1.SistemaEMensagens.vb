@@ -1,7 +1,6 @@
 Imports System
 Imports System.Text
 Imports System.Runtime.InteropServices
-Imports RepCid
 Imports System.Management
 Imports Microsoft.Win32
 Imports System.Security.Cryptography

@@ -1,5 +1,3 @@
-Imports RepCid
-Imports DirectShowLib
 Imports VB = Microsoft.VisualBasic
 Imports System.IO
 Imports Microsoft.VisualBasic.FileIO

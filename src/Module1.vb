@@ -13,10 +13,7 @@ Imports System.Drawing.Bitmap
 Imports System.Drawing.Graphics
 Imports System.Drawing.Imaging
 Imports System.Drawing.Drawing2D
-Imports System.Drawing.PixelFormat
 Imports System.Threading.Thread
-Imports WIMSCRIPTLib
-Imports DirectShowLib
 Imports System.Net.Sockets
 
 

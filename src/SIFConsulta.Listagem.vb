@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 Imports VB = Microsoft.VisualBasic
 Imports ADODB
-Imports DirectShowLib
 
 Partial Public Class SIFConsulta
     Inherits System.Windows.Forms.Form
