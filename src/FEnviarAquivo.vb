@@ -89,8 +89,7 @@ Public Class FEnviarAquivo
             sf = g_usuario & ", " & sf
         End If
 
-        ' OkCancel (1) + AbortRetryIgnore (2) = 3, which is YesNoCancel, so vbYes can be returned.
-        x = MsgBox(sf, MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Question, "Enviar Arquivos para Internet")
+        x = MsgBox(sf, MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question, "Enviar Arquivos para Internet")
 
         ' Any answer other than Yes ends the whole application.
         If x = vbYes Then

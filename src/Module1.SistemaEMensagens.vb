@@ -331,9 +331,7 @@ erro:
             ' An empty g_usuario still produces a leading ", ".
             strUsuario = g_usuario & ", "
         End If
-        ' vbOKCancel + vbAbortRetryIgnore is 1 + 2 = 3, the Yes/No/Cancel button set, so the
-        ' result is vbYes, vbNo or vbCancel.
-        FuncG_Msg = MsgBox(strUsuario & msg, vbOKCancel + vbAbortRetryIgnore + vbQuestion, s_titulo_msg)
+        FuncG_Msg = MsgBox(strUsuario & msg, vbYesNoCancel + vbQuestion, s_titulo_msg)
     End Function
     Public Sub msg_proc(ByVal p1, ByVal p2)
     End Sub

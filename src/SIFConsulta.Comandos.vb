@@ -18,9 +18,8 @@ Partial Public Class SIFConsulta
                     ProcG_Msg(xxxx)
                     chk_excluir_justificativas.Checked = False
                 Else
-                    ' 6 is the Yes result; any other answer unchecks the box so no deletion stays
-                    ' armed.
-                    If FuncG_Msg("Atenção! Confirma excluir a Autorização de Serviço que  'S E R Á'  selecionada a seguir ? ") = 6 Then
+                    ' Any answer other than Yes unchecks the box so no deletion stays armed.
+                    If FuncG_Msg("Atenção! Confirma excluir a Autorização de Serviço que  'S E R Á'  selecionada a seguir ? ") = vbYes Then
                     Else
                         ' w_inicio is "sim" only while the box is unchecked in code, so this
                         ' handler returns at once meanwhile.
@@ -33,7 +32,7 @@ Partial Public Class SIFConsulta
 
         Else
 
-            If FuncG_Msg("Atenção! Confirma excluir a justificativa que  'S E R Á'  selecionada a seguir ? ") = 6 Then
+            If FuncG_Msg("Atenção! Confirma excluir a justificativa que  'S E R Á'  selecionada a seguir ? ") = vbYes Then
             Else
                 w_inicio = "sim"
                 chk_excluir_justificativas.Checked = False
