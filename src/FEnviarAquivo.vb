@@ -115,16 +115,10 @@ erro_:
 
     End Sub
 
-    Private Sub Form2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FEnviarAquivo_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
-        Dim textBoxHeight As Integer
-        Dim textBoxWidth As Integer
-
-        textBoxHeight = 337
-        Me.Height = textBoxHeight
-
-        textBoxWidth = 760
-        Me.Width = textBoxWidth
+        Me.Height = 337
+        Me.Width = 760
 
         ' Centers the form on the primary screen. For example, a 1920 wide screen gives Left =
         ' (1920 - 760) / 2 = 580.

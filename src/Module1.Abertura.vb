@@ -497,18 +497,18 @@ Trata_Erro:
         End If
 
         On Error GoTo Trata_Erro
-        Dim numeroDoArquivo As String
+        Dim numeroDoArquivo As Integer
         numeroDoArquivo = FreeFile()
 
         'rotina abre arquivo
-        FileOpen(CInt(numeroDoArquivo), n_arq, OpenMode.Input)
+        FileOpen(numeroDoArquivo, n_arq, OpenMode.Input)
 
         If p_tipo = "1" Then
 
             i = 0
-            Do Until EOF(CInt(numeroDoArquivo))
+            Do Until EOF(numeroDoArquivo)
 
-                linha_dado = LineInput(CInt(numeroDoArquivo))
+                linha_dado = LineInput(numeroDoArquivo)
                 If Len(Trim(linha_dado)) > 0 Then
                     ' Only lines starting with "[" are stored, with brackets removed, so "[ABC]"
                     ' becomes "ABC". The index still advances on other non-blank lines, which
@@ -521,15 +521,15 @@ Trata_Erro:
                 End If
             Loop
 
-            FileClose(CInt(numeroDoArquivo))
+            FileClose(numeroDoArquivo)
             On Error GoTo 0
             Exit Function
         End If
 
         i = 0
-        Do Until EOF(CInt(numeroDoArquivo))
+        Do Until EOF(numeroDoArquivo)
 
-            linha_dado = LineInput(CInt(numeroDoArquivo))
+            linha_dado = LineInput(numeroDoArquivo)
             If Len(Trim(linha_dado)) > 0 Then
                 ' Every non-blank line is kept as is, in file order.
                 g_lin(i) = linha_dado
@@ -538,13 +538,13 @@ Trata_Erro:
             End If
         Loop
 
-        FileClose(CInt(numeroDoArquivo))
+        FileClose(numeroDoArquivo)
         On Error GoTo 0
         Exit Function
 Trata_Erro:
         Arq_ler = Err.Number & "-" & Err.Description
         On Error GoTo 0
-        FileClose(CInt(numeroDoArquivo))
+        FileClose(numeroDoArquivo)
         Exit Function
     End Function
 

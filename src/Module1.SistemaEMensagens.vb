@@ -28,7 +28,7 @@ Partial Module Module1
     ''' example, piece("a|b|c", 2) = "b".
     ''' </summary>
     Public Function piece(ByVal x As String, ByVal ii As Integer, Optional ByVal separa As String = "|") As Object
-        Dim Str3 As String = ""
+        Dim s_separador_acrescentado As String = ""
         Dim i, j As Integer
         Dim contador As Long
         Dim s_resultado As String
@@ -51,7 +51,7 @@ Partial Module Module1
         ' separator.
         If Mid$(s_resultado, Len(s_resultado), Len(separa)) <> separa Then
             s_resultado = s_resultado + separa 'caso o separador não seja o ultimo caracter
-            Str3 = "sim"
+            s_separador_acrescentado = "sim"
         End If
         If ii = 1 Then
             piece = Mid$(s_resultado, 1, InStr(1, s_resultado, separa) - 1)
@@ -70,7 +70,7 @@ Partial Module Module1
             piece = Mid$(s_resultado, i, InStr(i, s_resultado, separa) - i)
         End If
         If InStr(1, s_resultado, separa) = 0 Then
-            If Str3 = "sim" And piece <> "" Then
+            If s_separador_acrescentado = "sim" And piece <> "" Then
                 piece = Mid$(piece, 1, Len(piece) - Len(separa) + 1)
             End If
         End If

@@ -13,9 +13,9 @@ Partial Public Class SIFConsulta
                 ' Deleting authorizations needs "1" in the second "|" field of this user's
                 ' configuration record.
                 If piece(um_parm_rec(0, 49, "", "_parm", "_configuracoes" & g_usuario), 2, "|") <> "1" Then
-                    Dim xxxx As String = "Atenção! Usuário não Autorizado a Excluir Autorização." & vbCr
-                    xxxx = xxxx & "Verifique no Cadastro de Usuário."
-                    ProcG_Msg(xxxx)
+                    Dim w_msg As String = "Atenção! Usuário não Autorizado a Excluir Autorização." & vbCr
+                    w_msg = w_msg & "Verifique no Cadastro de Usuário."
+                    ProcG_Msg(w_msg)
                     chk_excluir_justificativas.Checked = False
                 Else
                     ' Any answer other than Yes unchecks the box so no deletion stays armed.

@@ -31,10 +31,8 @@ Partial Public Class SIFConsulta
 
         '==========buscar a consgulta======================================================================================
         x_cod_proc = piece(p_w_tipo, 1, "|")
-        Dim espera As String
-        espera = x_cod_proc
         w_inicio = "nao"
-        x_ssql = fcon_ssql(espera, x_parametro, x_cabecalho)
+        x_ssql = fcon_ssql(x_cod_proc, x_parametro, x_cabecalho)
         '======================================================================================================================
         If x_ssql = "" Then
             ProcG_Msg("pesquisa nao cadastrada")
