@@ -250,16 +250,16 @@ Partial Public Class SIFConsulta
     ''' so it gets the path with "/" (Windows takes it too).
     ''' </summary>
     Private Function rec_foto(ByVal p_nome_foto As Object) As Object
-        On Error GoTo L0
+        On Error GoTo trata_erro
 
 
         rec_foto = ""
         Picture1.Image = Image.FromFile(Replace(p_nome_foto, "\", "/"))
 
         Exit Function
-L0:
+trata_erro:
         Picture1.Image = Nothing
-        rec_foto = Err().Description
+        rec_foto = Err.Description
     End Function
 
     ''' <summary>

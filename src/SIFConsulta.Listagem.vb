@@ -46,7 +46,7 @@ Partial Public Class SIFConsulta
         ini_proc(Me)
         Rst_query = fg_sql(x_ssql, "Selecionar consulta generica")
         ' The count label stays hidden until the record count is known at the end.
-        lab_selecionados.Visible() = False
+        lab_selecionados.Visible = False
         xx = ""
         ' Whatever x_cabecalho holds after fcon_ssql is dropped here, and the header is rebuilt
         ' for the kind below.
@@ -57,28 +57,28 @@ Partial Public Class SIFConsulta
         ' Each control below is placed from the Top, Left, Width or Height of one placed before
         ' it, starting from List1. These lines must keep this order, or a control would be placed
         ' from a position that has not been set yet.
-        chk_gerar_arquivo.Top() = List1.Top + List1.Height + 10
-        chk_gerar_arquivo.Left() = List1.Left
-        lab_selecionados.Top() = chk_gerar_arquivo.Top
+        chk_gerar_arquivo.Top = List1.Top + List1.Height + 10
+        chk_gerar_arquivo.Left = List1.Left
+        lab_selecionados.Top = chk_gerar_arquivo.Top
 
-        Frame1.Top() = chk_gerar_arquivo.Top + chk_gerar_arquivo.Height + 15
-        txt_pesquisa.Top() = Frame1.Top + Frame1.Height + 5
-        cmd_sair.Left() = Frame1.Left + Frame1.Width + 25
-        cmd_sair.Top() = Frame1.Top + 5
-        cmd_pesquisar.Left() = txt_pesquisa.Left + 5
+        Frame1.Top = chk_gerar_arquivo.Top + chk_gerar_arquivo.Height + 15
+        txt_pesquisa.Top = Frame1.Top + Frame1.Height + 5
+        cmd_sair.Left = Frame1.Left + Frame1.Width + 25
+        cmd_sair.Top = Frame1.Top + 5
+        cmd_pesquisar.Left = txt_pesquisa.Left + 5
         ' Same rounding as for the list width: the Double sum becomes a whole-pixel Top when
         ' assigned.
-        cmd_pesquisar.Top() = txt_pesquisa.Top + txt_pesquisa.Height + 3.3333333333333335
+        cmd_pesquisar.Top = txt_pesquisa.Top + txt_pesquisa.Height + 3.3333333333333335
 
-        chk_fun.Top() = cmd_sair.Top
-        chk_fun.Left() = cmd_sair.Left + cmd_sair.Width + 15
-        chk_nao_lista_funcionario_inativo.Top() = cmd_sair.Top
-        chk_nao_lista_funcionario_inativo.Left() = chk_fun.Left + chk_fun.Width + 15
+        chk_fun.Top = cmd_sair.Top
+        chk_fun.Left = cmd_sair.Left + cmd_sair.Width + 15
+        chk_nao_lista_funcionario_inativo.Top = cmd_sair.Top
+        chk_nao_lista_funcionario_inativo.Left = chk_fun.Left + chk_fun.Width + 15
 
-        opt_func0.Top() = chk_fun.Top + chk_fun.Height + 15
-        opt_func0.Left() = chk_fun.Left
-        opt_func1.Top() = chk_fun.Top + chk_fun.Height + 15
-        opt_func1.Left() = opt_func0.Left + opt_func0.Width + 15
+        opt_func0.Top = chk_fun.Top + chk_fun.Height + 15
+        opt_func0.Left = chk_fun.Left
+        opt_func1.Top = chk_fun.Top + chk_fun.Height + 15
+        opt_func1.Left = opt_func0.Left + opt_func0.Width + 15
 
         ' The list shows fixed-width text, so each header below must use the same column widths
         ' and field order as the row branch for the same kind in the loop. w_alinha holds one code
@@ -1329,7 +1329,7 @@ Partial Public Class SIFConsulta
             lab_selecionados.Text = "Qtd. Linhas selecionadas: " & CStr(Rst_query.RecordCount)
             ' This must run after the window and List1 widths are set below. The label's right
             ' edge sits 10 pixels inside the right edge of the list.
-            lab_selecionados.Left() = List1.Left + List1.Width - (lab_selecionados.Width + 10)
+            lab_selecionados.Left = List1.Left + List1.Width - (lab_selecionados.Width + 10)
 
         End If
         ' The recordset stays open until here because RecordCount is read just above.
