@@ -537,7 +537,7 @@ trata_erro:
 
     End Sub
 
-    Private Sub cmd_resgatar_coletor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_ler_do_coletor.Click
+    Private Sub cmd_ler_do_coletor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmd_ler_do_coletor.Click
 
         If txt_tb_funcionario_codigo.Text = "" Then
             ProcG_Msg("Atenção! Selecione um Funcionário")

@@ -951,8 +951,8 @@ Partial Public Class SIFConsulta
                 List1.Items.Add(w_num_aux)
             ElseIf x_cod_proc = "horario_dia" Then
                 w_num_aux = ""
-                w_num_aux = w_num_aux & f_tam(CStr(Fg_rec_strg(Rst_query.Fields(0).Value, "dd/MM/yy HH:mm")), 6, "c")
-                w_num_aux = w_num_aux & f_tam(CStr(Fg_rec_strg(Rst_query.Fields(1).Value, "dd/MM/yy HH:mm")), 6, "c")
+                w_num_aux = w_num_aux & f_tam(Fg_rec_strg(Rst_query.Fields(0).Value, "dd/MM/yy HH:mm"), 6, "c")
+                w_num_aux = w_num_aux & f_tam(Fg_rec_strg(Rst_query.Fields(1).Value, "dd/MM/yy HH:mm"), 6, "c")
                 ' The sequence is shown one higher than stored, for example 0 is shown as 1. Under
                 ' Option Strict off, numeric text is converted before the addition.
                 w_num_aux = w_num_aux & f_tam(Rst_query.Fields(2).Value + 1, 3, "c")
