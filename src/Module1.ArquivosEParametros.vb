@@ -299,7 +299,7 @@ xError:
         Dim w, w1 As ADODB.Recordset
         Dim sql, ssql As String
         Dim i As Integer
-        Dim g_qtd As Integer = 64
+        Dim l_qtd As Integer = 64
 
         'Estou carregando os parmetros do usário
 
@@ -317,13 +317,13 @@ xError:
             sql = sql & "   where  tb_ccustog_nome    = '" & "_parm" & "'"
             sql = sql & "     and  tb_parametro_nome  = '" & Replace(g_usuario, "'", "''") & "'"
             sql = sql & "     and  tb_parametro_tipo  = 0 "
-            sql = sql & "     and  tb_parametro_seq   <  " & g_qtd + 1
+            sql = sql & "     and  tb_parametro_seq   <  " & l_qtd + 1
 
             w = fg_sql(sql, "Modulo 1 : param ")
 
             ' t must have at least 65 slots (0 to 64). Every slot is cleared first, so a sequence
             ' with no row reads as "".
-            For i = 0 To g_qtd
+            For i = 0 To l_qtd
                 t(i) = ""
             Next
 
@@ -331,7 +331,7 @@ xError:
 
                 If f_Null(w.Fields("tb_parametro_opcao").Value) <> "" Then
                     If f_Null(w.Fields("tb_parametro_seq").Value) <> "" Then
-                        If f_Null(w.Fields("tb_parametro_seq").Value) < g_qtd + 1 Then
+                        If f_Null(w.Fields("tb_parametro_seq").Value) < l_qtd + 1 Then
                             t(w.Fields("tb_parametro_seq").Value) = w.Fields("tb_parametro_opcao").Value
                         End If
                     End If
@@ -355,7 +355,7 @@ xError:
                 i = i
             End If
         End If
-        For i = 0 To g_qtd
+        For i = 0 To l_qtd
 
             ' xx must hold sequence numbers wrapped in commas, with a leading and a trailing
             ' comma, so that ",2," cannot match inside ",12,". For example ",2,5," writes only

@@ -68,11 +68,11 @@ Partial Module Module1
         rst = fg_sql(sql, "centro de custo do grupo - funcao: fg_ccusto_do_grupo")
 
         fg_ccusto_do_grupo = ""
-        While rst.eof = false
+        While rst.EOF = False
             fg_ccusto_do_grupo = fg_ccusto_do_grupo & rst.Fields("tb_centrocusto_codigo").Value & ","
-            rst.movenext()
+            rst.MoveNext()
         End While
-        rst.close()
+        rst.Close()
         rst = Nothing
         If fg_ccusto_do_grupo <> "" Then
             fg_ccusto_do_grupo = Mid(fg_ccusto_do_grupo, 1, Len(fg_ccusto_do_grupo) - 1)
@@ -110,7 +110,7 @@ Partial Module Module1
         f_dt_critica = ""
         Dim i As Integer
         Dim j As String
-        Dim semanadt As String
+        Dim separador_data As String
 
         Dim vhora As String
 
@@ -134,13 +134,13 @@ Partial Module Module1
         j = Fg_dthoje()
         For i = 1 To Len(j)
             If Not IsNumeric(Mid(j, i, 1)) Then
-                semanadt = Mid(j, i, 1)
+                separador_data = Mid(j, i, 1)
                 Exit For
             End If
         Next i
         ' Once the separators are removed only digits may remain, so any other character rejects
         ' the entry before any padding.
-        If Not IsNumeric(Replace(xdt, semanadt, "")) Then
+        If Not IsNumeric(Replace(xdt, separador_data, "")) Then
             g_erro = "Dia inválido!"
             Exit Function
         End If
@@ -151,7 +151,7 @@ Partial Module Module1
 
         ' A bare day such as "5" becomes "05" followed by the current month and year.
         If Len(xdt) = 2 Then
-            xdt = xdt & semanadt & Fg_rec_strg(Fg_dthoje_hora(), "MM") & semanadt & Fg_rec_strg(Fg_dthoje_hora(), "yyyy")
+            xdt = xdt & separador_data & Fg_rec_strg(Fg_dthoje_hora(), "MM") & separador_data & Fg_rec_strg(Fg_dthoje_hora(), "yyyy")
         End If
         j = xdt
         ' A one-digit day and month are zero-padded so that, with the separators removed, the
@@ -170,7 +170,7 @@ Partial Module Module1
             End If
         End If
         If Len(j) = 5 Then
-            j = j & semanadt & Fg_rec_strg(Fg_dthoje_hora(), "yyyy")
+            j = j & separador_data & Fg_rec_strg(Fg_dthoje_hora(), "yyyy")
         End If
         ' Four characters here means day and month were typed without a separator, as in "0503",
         ' so the year is appended with no separator.
@@ -190,7 +190,7 @@ Partial Module Module1
         End If
 
         'aqui posso facilmente colocar os caracteres de formatacao do campo pois analisei a data 
-        j = Mid(j, 1, 2) & semanadt & Mid(j, 3, 2) & semanadt & Mid(j, 5, 4)
+        j = Mid(j, 1, 2) & separador_data & Mid(j, 3, 2) & separador_data & Mid(j, 5, 4)
         
         xdt = j
         ' Day and month are compared against 31 and 12 before IsDate so the user sees a specific
@@ -207,7 +207,7 @@ Partial Module Module1
             g_erro = "Data inválida!"
             Exit Function
         End If
-        If Len(Fg_rec_strg(xdt, "dd" & semanadt & "MM" & semanadt & "yyyy")) <> 10 Then
+        If Len(Fg_rec_strg(xdt, "dd" & separador_data & "MM" & separador_data & "yyyy")) <> 10 Then
             g_erro = "Data inválida!"
             Exit Function
         End If
@@ -216,14 +216,14 @@ Partial Module Module1
         ' Errors from CDate are suppressed; j then stays empty and the entry is reported as
         ' invalid.
         On Error Resume Next
-        j = CDate(Fg_rec_strg(xdt, "dd" & semanadt & "MM" & semanadt & "yyyy"))
+        j = CDate(Fg_rec_strg(xdt, "dd" & separador_data & "MM" & separador_data & "yyyy"))
         If j = "" Then
             g_erro = "Data inválida!"
             Exit Function
         End If
         On Error GoTo 0
 
-        j = DateDiff("d", Fg_rec_strg(xdt, "dd" & semanadt & "MM" & semanadt & "yyyy"), Fg_rec_strg(xdt, "dd" & semanadt & "MM" & semanadt & "yyyy"))
+        j = DateDiff("d", Fg_rec_strg(xdt, "dd" & separador_data & "MM" & separador_data & "yyyy"), Fg_rec_strg(xdt, "dd" & separador_data & "MM" & separador_data & "yyyy"))
         If j = "" Then
             g_erro = "Data inválida!"
             Exit Function
@@ -255,7 +255,7 @@ Partial Module Module1
             vhora = " " & vhora
         End If
 
-        f_dt_critica = Fg_rec_strg(xdt, "dd" & semanadt & "MM" & semanadt & "yyyy") & vhora
+        f_dt_critica = Fg_rec_strg(xdt, "dd" & separador_data & "MM" & separador_data & "yyyy") & vhora
 
         If Abs(CDbl(Fg_rec_strg(Fg_dthoje_hora(), "yyyy")) - CDbl(Fg_rec_strg(xdt, "yyyy"))) > 5 Then
         End If

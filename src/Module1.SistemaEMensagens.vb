@@ -86,9 +86,9 @@ Partial Module Module1
             End If
         End If
     End Function
-    Public Function fg_chk_value(ByVal s_falue)
-        If f_Null(s_falue) = "" Then fg_chk_value = 0 : Exit Function
-        Select Case CStr(s_falue)
+    Public Function fg_chk_value(ByVal s_value)
+        If f_Null(s_value) = "" Then fg_chk_value = 0 : Exit Function
+        Select Case CStr(s_value)
             ' Matching is case-sensitive, so "false" or "FALSO" gives 1.
             Case "0", "False", "Falso", ""
                 fg_chk_value = 0

@@ -288,13 +288,13 @@ Pdata:
 	''' <summary>
 	''' Returns -1 (true) for any value except "0", "False", "Falso" or empty.
 	''' </summary>
-	Public Function fg_value(ByVal s_falue)
+	Public Function fg_value(ByVal s_value)
 		Dim x As String
-		If f_Null(s_falue) = "" Then
+		If f_Null(s_value) = "" Then
 			fg_value = 0
 			Exit Function
 		Else
-			x = s_falue
+			x = s_value
 			If x = "0" Or x = "False" Or x = "Falso" Or x = "" Then
 				fg_value = 0
 			Else
